@@ -156,6 +156,12 @@ Module Module1
         persistFile.Save(linkPath, True)
     End Sub
 
+    ' シェルリンク (CLSID_ShellLink)
+    <ComImport(),
+     Guid("00021401-0000-0000-C000-000000000046")>
+    Private Class ShellLink
+    End Class
+
     ''' <summary>
     ''' COM calls these methods by vtable slot, so every method must stay declared in the native
     ''' order, including unused ones. Reordering or dropping one makes SetPath and the others hit
