@@ -1,0 +1,194 @@
+-- Rows a first start needs: one member (PC 01 with user 1 in group 1, PC 02 without users), its dictionaries,
+-- the settings and code lists the screens load, and the template rows (member 0 / PC 0) copied for new users.
+-- Users and groups are numbered by T070Numbering.GetNo("004"/"005").ToString, so their ids are plain numbers.
+-- The empty-password hash is the lower-case hex MD5 of "".
+
+-- member, PCs, group, user
+insert into t070memberdic values
+  ('0000000001', '01', 'テスト会員', 20000101, 99991231, '1', '0', '0', '0', '0', '0', '0'),
+  ('0000000001', '02', 'テスト会員', 20000101, 99991231, '1', '0', '0', '0', '0', '0', '0');
+
+insert into t070grplinmst values
+  ('0000000001', '01', '1', 'グループ1', '0', 'd41d8cd98f00b204e9800998ecf8427e', '0', now(), now(), '1', '1');
+insert into t070grpmststg values
+  ('0000000001', '01', '1', '1', '0', '0', now(), now(), '1', '1'),
+  ('0000000001', '01', '1', '2', '0', '0', now(), now(), '1', '1'),
+  ('0000000001', '01', '1', '3', '0', '0', now(), now(), '1', '1');
+
+insert into t070usrlinmst (com_member_id, com_pc_id, login_user_id, login_user_name, login_group_id, del_kbn,
+  haitatsumail_kbn, saihaitatsumail_kbn, haitatsukanryo_mail_kbn, kyokudome_mail_kbn, yupack_unchin_calc_kbn,
+  yubin_unchin_calc_kbn, kounou_sashidashihyo_prt_kbn, betsunou_sashidashihyo_prt_kbn, tsuiseki_no_torikomi_flg,
+  line_information_kbn, goirai_same_flg, branchshop_kbn, seikyu_tax_kbn, seikyu_tax_calc_kbn, reduced_tax_calc_kbn,
+  shiharai_kigen_flg, toroku_ymd, koshin_ymd, koshin_login_group_id, koshin_login_user_id)
+values ('0000000001', '01', '1', 'ユーザー1', '1', '0', '1', '1', '1', '1', '0', '0', '0', '0', '0', '1', '1', '0',
+  '0', '0', '0', '0', now(), now(), '1', '1');
+
+insert into t070memberlindic values
+  ('0000000001', '01', '1', 20000101, 99991231, 'ユーザー1', '000001', '0', '0', '0', now(), now(), '1', '1');
+insert into t070memberfardic values
+  ('0000000001', '01', '000001', 20000101, 99991231, 'テスト差出事業所', '00000', '00000', '0', now(), now(), '1', '1');
+insert into t070memberfarpdtdic values
+  ('0000000001', '01', '000001', '00101', 20000101, 99991231, '00000000', '00000000', '00000000', '00000000', '0', '1',
+   now(), now(), '1', '1'),
+  ('0000000001', '01', '000001', '00103', 20000101, 99991231, '00000000', '00000000', '00000000', '00000000', '0', '1',
+   now(), now(), '1', '1');
+insert into t070convrnpslclacgopdt values
+  ('0', '0', '0', '0', '0', '0', '0', '0', '0', '0', '00101', '101', '', ''),
+  ('0', '0', '0', '1', '0', '0', '0', '0', '0', '0', '00103', '103', '', '');
+
+insert into t070podstg values
+  ('0000000001', '01', '1', '1', '0', '0', '', '', '', '', '', '', '', '0', '1', '0', '0', '0', '0', '0', '', '0',
+   now(), now(), '1', '1', '10', '0', '', '');
+
+-- numbering: 001 kanri_no, 002 kokyaku_long_seq, 004 user, 005 group, 006 syori_no, 008 集約番号
+insert into t070numbering
+  select '0000000001', p, k, case when p = '01' and k in ('004', '005') then 1 else 0 end
+  from (values ('01'), ('02')) pc(p), (values ('001'), ('002'), ('004'), ('005'), ('006'), ('008')) kind(k);
+
+-- settings: 7 = master sharing choices (code_no, constant01), 44 = re-search count after import, 70 = monitor interval
+insert into t070sigstgmst (sys_code_id, code_no, code_nm, constant01) values
+  ('7', '0', 'マスタ共有区分', '共通'),
+  ('7', '1', 'マスタ共有区分', 'グループ別'),
+  ('44', '0', '取込後再検索件数', '1000'),
+  ('70', '0', '監視間隔', '0');
+
+-- label settings (template rows and user 1's copy) and report names
+insert into t070defldgshtmst values
+  ('0000000', '管理帳票'), ('1100510', 'ゆうパック'), ('1100570', 'ゆうパック(代引)'), ('2100110', 'ゆうメール');
+insert into t070prtlblcnfmst (com_member_id, com_pc_id, login_group_id, login_user_id, comprint_no, comprint_eda_no,
+  use_kbn, yupac_shitei_kbn, yubin_mail_shitei_kbn, yupac_daibiki_shitei_kbn, rcdaplsttymd, rcdapltmtymd,
+  toroku_ymd, koshin_ymd, koshin_login_group_id, koshin_login_user_id, yobi9_kbn, convenience_uketori_kbn,
+  ittai_picking_kbn, ittai_paid_kbn)
+select g.m, g.p, g.g, g.u, c.n, 1, '1', c.yp, c.ym, c.yd, 20000101, 99991231, now(), now(), g.g, g.u, '0', '0', '0', '0'
+from (values ('0', '0', '0', '0'), ('0000000001', '01', '1', '1')) g(m, p, g, u),
+     (values ('0000000', '0', '0', '0'), ('1100510', '1', '0', '0'), ('1100570', '1', '0', '1'),
+             ('2100110', '0', '1', '0')) c(n, yp, ym, yd);
+
+insert into t070sepdefldgshtmsther values
+  ('0', '0', '0', '0', '0000000', 1, 1, '管理帳票', 'KanriReport', '0', 1, now(), now());
+insert into t070sepdefldgshtmstbdw values
+  ('0', '0', '0', '0', '0000000', 1, '01', 1, '0', 'kanri_no', '管理番号', '', '0', null, null, '0', null, null, '0',
+   null, null, 'MS Gothic', 9, '0', '0', '0', now(), now());
+
+-- shipment templates: one per entry type (01..07), input_kbn 'B' marks the default
+insert into t070dtplpcplntrxher_1 (com_member_id, com_pc_id, login_group_id, login_user_id, kanri_no, meisai_no,
+  meisai_eda_no, template_no, yubin_sbt, horei_sbt, motochaku_sbt, daibiki_sbt, kakitome_security_sbt,
+  todoke_keisho_kbn, goirai_keisho_kbn, entry_type, tpl_id)
+select '0', '0', '0', '0', 'TPL' || e, '1', '1', e, '0', '0', '0', '0', '0', '0', '0', e, e
+from (values ('01'), ('02'), ('03'), ('04'), ('05'), ('06'), ('07')) t(e);
+insert into t070dtplpcplntrxher_2 (com_member_id, com_pc_id, login_group_id, login_user_id, kanri_no, meisai_no,
+  meisai_eda_no, syuka_keisho_kbn, waremono_kbn, namamono_kbn, binrui_kbn, sakasama_ng_kbn, shitadumi_ng_kbn,
+  over_25kg_kbn, haitatsushitei_sbt, sashidashi_kbn, yupack_oufukuwari_kbn, yupack_fukusuwari_kbn,
+  yupack_doitsuwari_kbn, yupack_seisakuwari_kbn, sou_kosu, yuso_kosu, kukoriyo_kbn, leisure_kbn)
+select '0', '0', '0', '0', kanri_no, '1', '1', '0', '0', '0', '0', '0', '0', '0', '0', '0', '0', '0', '0', '0', 1, 1, '0', '0'
+from t070dtplpcplntrxher_1;
+insert into t070dtplpcplntrxher_3 (com_member_id, com_pc_id, login_group_id, login_user_id, kanri_no, meisai_no,
+  meisai_eda_no, shiten_renkei_kbn, daibiki_matome_kbn, daibiki_sokin_kbn, input_kbn, input_hojo_kbn, del_kbn,
+  toroku_ymd, koshin_ymd, koshin_login_group_id, koshin_login_user_id)
+select '0', '0', '0', '0', kanri_no, '1', '1', '0', '0', '0', 'B', '0', '0', now(), now(), '0', '0'
+from t070dtplpcplntrxher_1;
+insert into t070tpldpcplntrxcnf_1
+  select '0', '0', '0', '0', entry_type, tpl_id, '標準', now(), now(), '0', '0' from t070dtplpcplntrxher_1;
+insert into t070tpldpcplntrxcnf_2
+  select '0', '0', '0', '0', tpl_id, 'yubin_sbt', '0', now(), now(), '0', '0' from t070dtplpcplntrxher_1;
+insert into t070tpldpcplntrxbdw (com_member_id, com_pc_id, login_group_id, login_user_id, tpl_id, meisai_no,
+  shohin_suryo, tax_rate_kbn, toroku_ymd, koshin_ymd, koshin_login_group_id, koshin_login_user_id)
+  select '0', '0', '0', '0', tpl_id, '1', 1, '10', now(), now(), '0', '0' from t070dtplpcplntrxher_1;
+
+-- the member's copies, made as part 003 makes them for a new user: member and PC replaced (and, for the report
+-- layouts, group and user as well), the other columns kept
+do $$
+declare t text;
+begin
+  foreach t in array array['t070dtplpcplntrxher_1', 't070dtplpcplntrxher_2', 't070dtplpcplntrxher_3',
+    't070tpldpcplntrxcnf_1', 't070tpldpcplntrxcnf_2', 't070tpldpcplntrxbdw', 't070sepdefldgshtmsther',
+    't070sepdefldgshtmstbdw'] loop
+    execute 'create temp table c as select * from ' || t;
+    update c set com_member_id = '0000000001', com_pc_id = '01';
+    if t like 't070sepdef%' then
+      update c set login_group_id = '1', login_user_id = '1';
+    end if;
+    execute 'insert into ' || t || ' select * from c';
+    drop table c;
+  end loop;
+end $$;
+
+-- code lists (T070CodMst): one line per code class, codes as code:name separated by |
+insert into t070codmst (syscode1, code_no, code_nm, code_ryaku_nm, sort_no, apl_stt_ymd, apl_tmt_ymd)
+select c, split_part(x, ':', 1), split_part(x, ':', 2), split_part(x, ':', 2), o, 20000101, 99991231
+from (values
+  ('郵便種別', '0:ゆうパック|1:定形郵便|2:定形外郵便|3:ゆうメール|4:はがき|5:レターパック|6:スマートレター|7:速達|8:配達日指定郵便|9:ゆうパケット'),
+  ('保冷種別', '0:なし|1:冷蔵|2:冷凍'),
+  ('元／着払い種別', '0:元払い|1:着払い|2:代引'),
+  ('代引種別', '0:なし|1:代引'),
+  ('書留／セキュリティ／特定記録種別', '0:なし|1:一般書留|2:簡易書留|3:特定記録|4:セキュリティ'),
+  ('速達・配達日指定種別', '0:なし|1:速達|2:配達日指定|3:配達時間帯指定|6:休日配達'),
+  ('配達時間帯区分', '0:指定なし|1:午前中|2:12時～14時|3:14時～16時|4:16時～18時|5:18時～20時|6:19時～21時'),
+  ('配達時間帯区分（郵便）', '0:指定なし|1:午前中|2:午後'),
+  ('発送予定時間区分', '0:指定なし|1:午前|2:午後'),
+  ('支店連携可否区分', '0:連携しない|1:支店直接連携|2:全国連携'),
+  ('出荷先発行可否区分', '0:発行しない|1:発行する'),
+  ('支店連携区分', '0:なし|1:支店連携|2:全国連携'),
+  ('入力区分', '1:ゆうパック|2:郵便|3:ゆうパケット|4:ゆうメール|5:ペーパレス|6:国際|7:コンビニ受取'),
+  ('入力補助区分', '0:正常|1:警告あり|2:エラーあり|3:確認済み'),
+  ('消費税率区分', '10:10%|8:8%(軽減)'),
+  ('消費税計算区分', '0:切捨て|1:四捨五入|2:切上げ'),
+  ('消費税課税負担者区分', '0:差出人|1:受取人'),
+  ('商品サイズ区分', '60:60サイズ|80:80サイズ|100:100サイズ|120:120サイズ|140:140サイズ|160:160サイズ|170:170サイズ'),
+  ('商品厚さ区分', '1:厚さ1cm|2:厚さ2cm|3:厚さ3cm'),
+  ('重量ゆうパック区分', '0:通常|1:重量ゆうパック'),
+  ('定形外郵便物規格設定区分', '0:規格内|1:規格外'),
+  ('敬称区分', '0:様|1:御中|2:殿|3:なし'),
+  ('メール１種別', '0:パソコン|1:携帯'),
+  ('メール２種別', '0:パソコン|1:携帯'),
+  ('局留め区分', '0:なし|1:郵便局留め'),
+  ('郵便局留めメール利用区分', '0:利用しない|1:利用する'),
+  ('お届け予定メール利用区分', '0:利用しない|1:利用する'),
+  ('ご不在連絡メール利用区分', '0:利用しない|1:利用する'),
+  ('お届け完了メール利用区分', '0:利用しない|1:利用する'),
+  ('お届け通知はがき使用区分', '0:使用しない|1:使用する'),
+  ('ご依頼主 利用者同一区分', '0:別|1:同一'),
+  ('ご依頼主 メール利用区分', '0:利用しない|1:利用する'),
+  ('荷送人指図区分', '0:なし|1:返送|2:放棄'),
+  ('こわれもの区分', '0:なし|1:こわれもの'),
+  ('なまもの区分', '0:なし|1:なまもの'),
+  ('ビン類区分', '0:なし|1:ビン類'),
+  ('逆さま厳禁区分', '0:なし|1:逆さま厳禁'),
+  ('下積み厳禁区分', '0:なし|1:下積み厳禁'),
+  ('差出方法区分', '0:窓口|1:集荷'),
+  ('ゆうパック往復割引', '0:なし|1:あり'),
+  ('ゆうパック複数個割引', '0:なし|1:あり'),
+  ('ゆうパック同一割引', '0:なし|1:あり'),
+  ('ゆうパック政策運賃割引', '0:なし|1:あり'),
+  ('セット商品名ラベル印字区分', '0:印字しない|1:印字する'),
+  ('空港利用区分', '0:なし|1:空港ゆうパック'),
+  ('レジャー区分', '0:なし|1:ゴルフ|2:スキー'),
+  ('送状発行場所区分', '0:自社|1:郵便局'),
+  ('出荷先送状発行通知区分', '0:通知しない|1:通知する'),
+  ('代引送金方法区分', '0:単票送金|1:まとめ送金'),
+  ('代引まとめ区分', '0:まとめない|1:まとめる|2:完全合算'),
+  ('代引まとめ決済種別', '0:なし|1:振替|2:総合口座'),
+  ('引換金集約', '0:集約しない|1:集約する'),
+  ('引換金計算種別', '0:通常|1:内税'),
+  ('郵便番号エラー区分', '0:正常|1:エラー'),
+  ('特殊輸送区分', '0:なし|1:あり'),
+  ('支払方法区分', '0:現金|1:後納|2:別納'),
+  ('適用特別料金種別', '0:なし|1:特別料金'),
+  ('料金体系区分', '0:サイズ|1:重量'),
+  ('料金印刷指示区分', '0:印刷する|1:印刷しない'),
+  ('地帯区分', '0:通常|1:離島'),
+  ('交付種別', '0:なし|1:交付'),
+  ('出荷元先区分', '0:出荷元|1:出荷先'),
+  ('運賃使用区分', '0:使用しない|1:使用する'),
+  ('ゆうメール特別(承認)使用区分', '0:使用しない|1:使用する'),
+  ('削除処理区分', '0:有効|1:削除'),
+  ('事業所私書箱区分', '0:なし|1:事業所|2:私書箱'),
+  ('コンビニ等判別コード', '1:ファミリーマート|2:セブン-イレブン|3:ローソン'),
+  ('配達指定場所コード区分', '01:玄関前|02:宅配ボックス|03:メーターボックス|04:物置'),
+  ('チャイム区分', '0:鳴らす|1:鳴らさない'),
+  ('出力フィルタフォーマット種別', '1:ゆうパックプリント標準|2:楽天'),
+  ('エラー内容種別', '01:必須項目未入力|02:桁数超過|03:数値不正|04:値不正|05:日付不正|52:住所1分割|53:住所2分割|54:住所3分割|A3:重複データ|A4:コード不正|A7:該当データなし|A8:取込対象外|AE:元着・代引の組合せ不正|AO:サービス不可|AP:サービス変更|AQ:サービス対象外|AR:マスタ未登録|AW:配達指定日不正|AX:配達指定時間帯不正|B7:項目不足|BJ:その他'),
+  ('対応内容種別', '01:初期値を設定|02:切り捨て|04:取込不可|07:値を補正|10:分割|11:変換'),
+  ('エラー修正区分', '1:修正済み|2:警告|3:エラー'),
+  ('都道府県区分', '01:北海道|02:青森県|03:岩手県|04:宮城県|05:秋田県|06:山形県|07:福島県|08:茨城県|09:栃木県|10:群馬県|11:埼玉県|12:千葉県|13:東京都|14:神奈川県|15:新潟県|16:富山県|17:石川県|18:福井県|19:山梨県|20:長野県|21:岐阜県|22:静岡県|23:愛知県|24:三重県|25:滋賀県|26:京都府|27:大阪府|28:兵庫県|29:奈良県|30:和歌山県|31:鳥取県|32:島根県|33:岡山県|34:広島県|35:山口県|36:徳島県|37:香川県|38:愛媛県|39:高知県|40:福岡県|41:佐賀県|42:長崎県|43:熊本県|44:大分県|45:宮崎県|46:鹿児島県|47:沖縄県')
+) v(c, l), unnest(string_to_array(l, '|')) with ordinality u(x, o);
