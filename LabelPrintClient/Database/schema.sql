@@ -1,9 +1,12 @@
 -- Schema of the label client database (PostgreSQL stand-in for the Access/SQL Server database).
 -- Loaded by stubs/db/start after compat.sql; identifiers are unquoted, so PostgreSQL folds them to lower case.
--- Types: codes, ids, *_kbn/*_sbt/flags and yyyymmdd work dates are text; *_ymd validity columns (apl_*, RcdApl*)
--- are numeric yyyymmdd (compared with unquoted numbers); amounts, weights and counts are numeric; columns the
--- code stamps with the current time (toroku_ymd, koshin_ymd, ins_ymd, upd_ymd, *print_ymd, *_sagyo_ymd ...)
--- are timestamp(0), which format(x,'yyyy/mm/dd') and string literals both accept.
+-- Types: codes, ids (also meisai_no, which the code binds as strings), *_kbn/*_sbt/flags and yyyymmdd work dates
+-- are text; apl_stt_ymd/apl_tmt_ymd and T070PrtLblCnfMst.RcdApl* are numeric yyyymmdd (compared with unquoted
+-- numbers); amounts, weights and counts are numeric; columns the code stamps with the current time (toroku_ymd,
+-- koshin_ymd, ins_ymd, upd_ymd, *print_ymd, *_sagyo_ymd ...) are timestamp(0), which now(), format(x,'yyyy/mm/dd')
+-- and date strings all accept. Exceptions, each from its use: T030*.RcdApl* are text (compared with
+-- Format(now(),'yyyymmdd')), T070TsuisekiNo.conp_ymd is text (bound as a string), T070AdmShoriNo.shori_date is
+-- text (read through Nvl(x,'')), T070MstCndCaptur.disp_order/cond_no are bigint (read as Field(Of Long)).
 
 -- 会員辞書 (MemberDic)
 create table t070memberdic (
