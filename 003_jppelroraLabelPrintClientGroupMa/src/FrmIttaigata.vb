@@ -12,7 +12,7 @@ Imports System.Windows.Forms
 '*********************************************************************************************************************
 Public Class FrmIttaigata : Inherits BaseSubForm
 
-    Private service As UserGroupService = Nothing
+    Private service As UserDataService = Nothing
     Private strMemberID As String
     Private strPcID As String
     Private strGroup As String
