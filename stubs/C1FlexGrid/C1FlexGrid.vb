@@ -345,14 +345,20 @@ Public Class C1FlexGrid
         Return If(Columns.Contains(name), Columns(name).Index + 1, -1)
     End Function
 
+    ' 行 row の列 col が結び付いた DataRowView（結び付いていなければ Nothing）と、その列名
+    Private Function Bound(row As Integer, col As Integer, ByRef prop As String) As DataRowView
+        prop = Columns(col - 1).DataPropertyName
+        Return If(prop = "", Nothing, TryCast(BaseRow(row).DataBoundItem, DataRowView))
+    End Function
+
     ''' <summary>セルの値。行 0 は見出し。DBNull は Nothing で返す。書くと結び付いた DataRow に入る。</summary>
     Default Public Shadows Property Item(row As Integer, col As Integer) As Object
         Get
             If row < 1 Then Return Cols(col).Caption
             If col < 1 Then Return Nothing
-            Dim c = Columns(col - 1)
-            Dim drv = TryCast(BaseRow(row).DataBoundItem, DataRowView)
-            Dim v = If(drv IsNot Nothing AndAlso c.DataPropertyName <> "", drv.Row(c.DataPropertyName), BaseRow(row).Cells(col - 1).Value)
+            Dim prop As String = Nothing
+            Dim drv = Bound(row, col, prop)
+            Dim v = If(drv Is Nothing, BaseRow(row).Cells(col - 1).Value, drv.Row(prop))
             Return If(IsDBNull(v), Nothing, v)
         End Get
         Set(value As Object)
@@ -360,12 +366,12 @@ Public Class C1FlexGrid
                 Cols(col).Caption = CStr(value)
                 Return
             End If
-            Dim c = Columns(col - 1)
-            Dim drv = TryCast(BaseRow(row).DataBoundItem, DataRowView)
-            If drv IsNot Nothing AndAlso c.DataPropertyName <> "" Then
-                drv.Row(c.DataPropertyName) = If(value, DBNull.Value)
-            Else
+            Dim prop As String = Nothing
+            Dim drv = Bound(row, col, prop)
+            If drv Is Nothing Then
                 BaseRow(row).Cells(col - 1).Value = value
+            Else
+                drv.Row(prop) = If(value, DBNull.Value)
             End If
         End Set
     End Property
