@@ -1,7 +1,7 @@
 Imports jp.pelrora.LabelPrintClient.Z01I01V01
 Imports jp.pelrora.LabelPrintClient.Z01I01V01.Forms
 Imports jp.pelrora.LabelPrintClient.Z01I01V01.Controls
-Imports Priralor.Connection
+Imports Byd.Connection
 
 Public Class FrmAddUser
     Inherits BaseSubForm

@@ -96,11 +96,11 @@ Public Class UserDataService
         Return InTransaction(
             Sub(da)
                 With m_Form
-                    New UserLinkMasterEntity().InsertUser(member, pc, user, name, Kbn(.rdoSouSin01), Kbn(.rdoSouSin03), Kbn(.rdoSouSin05), Kbn(.rdoSouSin07),
+                    Call New UserLinkMasterEntity().InsertUser(member, pc, user, name, Kbn(.rdoSouSin01), Kbn(.rdoSouSin03), Kbn(.rdoSouSin05), Kbn(.rdoSouSin07),
                                                           Kbn(.rdoRyouKin01), Kbn(.rdoRyouKin03), Kbn(.rdoInsatu01), Kbn(.rdoInsatu03), .txtMail.Text,
                                                           .txtWebUserId.Text, .txtWebPassword.Text, .txtKoKyakuData.Text, TsuisekiNoTorikomi(), Kbn(.rdoLine01), da, isAdd)
-                    New EntT070MemberLinDic().InsertMemberLinDic(member, pc, user, name, farCd, sitenKahi, syuPrintKahi, da)
-                    New EntT070PodStg().InsertDefaultData(member, pc, " ", user, HassoKbn(), Kbn(.chkAnotherShopKbn), .txtAnotherShopNm.Text)
+                    Call New EntT070MemberLinDic().InsertMemberLinDic(member, pc, user, name, farCd, sitenKahi, syuPrintKahi, da)
+                    Call New EntT070PodStg().InsertDefaultData(member, pc, " ", user, HassoKbn(), Kbn(.chkAnotherShopKbn), .txtAnotherShopNm.Text)
                 End With
                 Call New PrtLblCnfMstRecord().SetPrtLblCnfMstDataById(user, da)
                 Call New SepDefLedgerSheetEntity().SetSepDefLdgShtMstBDwById(user, da)
@@ -117,11 +117,11 @@ Public Class UserDataService
         Return InTransaction(
             Sub(da)
                 With m_Form
-                    New UserLinkMasterEntity().UpdateUserData(member, pc, user, name, Kbn(.rdoSouSin01), Kbn(.rdoSouSin03), Kbn(.rdoSouSin05), Kbn(.rdoSouSin07),
+                    Call New UserLinkMasterEntity().UpdateUserData(member, pc, user, name, Kbn(.rdoSouSin01), Kbn(.rdoSouSin03), Kbn(.rdoSouSin05), Kbn(.rdoSouSin07),
                                                               Kbn(.rdoRyouKin01), Kbn(.rdoRyouKin03), Kbn(.rdoInsatu01), Kbn(.rdoInsatu03), .txtMail.Text,
                                                               .txtWebUserId.Text, .txtWebPassword.Text, .txtKoKyakuData.Text, TsuisekiNoTorikomi(), Kbn(.rdoLine01), da)
-                    New EntT070MemberLinDic().UpdateMemberFarMotCD(member, pc, user, farCd, name, sitenKahi, syuPrintKahi, da)
-                    New EntT070PodStg().UpdateData(member, pc, .gLoginGroupId, user, HassoKbn(), Kbn(.chkAnotherShopKbn), .txtAnotherShopNm.Text, da)
+                    Call New EntT070MemberLinDic().UpdateMemberFarMotCD(member, pc, user, farCd, name, sitenKahi, syuPrintKahi, da)
+                    Call New EntT070PodStg().UpdateData(member, pc, .gLoginGroupId, user, HassoKbn(), Kbn(.chkAnotherShopKbn), .txtAnotherShopNm.Text, da)
                 End With
             End Sub)
     End Function

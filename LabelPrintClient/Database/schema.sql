@@ -93,7 +93,7 @@ create table t070memberlindic (
 
 create table t070memberfardic (
   com_member_id text, com_pc_id text, far_mot_cd text, apl_stt_ymd numeric, apl_tmt_ymd numeric, mot_far_nm text,
-  lbrcorcod text, lbrobscod text, opt_fix_dat_kbn text, toroku_ymd timestamp(0), koshin_ymd timestamp(0),
+  lbrcorcod text, lbrobscod text, shop_cop_cd text, shop_cd text, opt_fix_dat_kbn text, toroku_ymd timestamp(0), koshin_ymd timestamp(0),
   koshin_login_group_id text, koshin_login_user_id text
 );
 

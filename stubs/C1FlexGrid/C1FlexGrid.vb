@@ -52,8 +52,8 @@ End Class
 
 ''' <summary>HitTest の結果（見出し行は 0、どこにも当たらなければ -1）。</summary>
 Public Class HitTestInfo
-    Public ReadOnly Row As Integer
-    Public ReadOnly Col As Integer
+    Public ReadOnly Property Row As Integer
+    Public ReadOnly Property Col As Integer
     Public Sub New(row As Integer, col As Integer)
         Me.Row = row
         Me.Col = col

@@ -1,4 +1,3 @@
-Imports System.ComponentModel
 Imports System.IO
 Imports C1.Win.C1FlexGrid
 
@@ -9,7 +8,7 @@ Namespace Z01I01V01.Controls
     ''' </summary>
     Public Class FlexGridEx
         Inherits C1FlexGrid
-        Implements IControlEx, ISupportInitialize
+        Implements IControlEx
 
         ''' <summary>行の選択に使う列</summary>
         Public Const SelectColumn As String = "選択"
@@ -92,11 +91,6 @@ Namespace Z01I01V01.Controls
             For i As Integer = 0 To visible.Count - 1
                 If Columns.Contains(visible(i)) Then Columns(visible(i)).DisplayIndex = Math.Min(first + i, Columns.Count - 1)
             Next
-        End Sub
-
-        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-        End Sub
-        Public Sub EndInit() Implements ISupportInitialize.EndInit
         End Sub
 
     End Class
