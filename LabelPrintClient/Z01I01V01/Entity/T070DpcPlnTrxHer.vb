@@ -64,8 +64,4 @@ Namespace Z01I01V01.Entity
 
     End Class
 
-    ''' <summary>お問い合わせ番号の枠</summary>
-    Public Class T070TsuisekiNo
-    End Class
-
 End Namespace

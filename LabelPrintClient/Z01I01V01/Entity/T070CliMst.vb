@@ -54,31 +54,4 @@ Namespace Z01I01V01.Entity
 
     End Class
 
-    ''' <summary>顧客マスタ (T070CliMst の別名)</summary>
-    Public Class CustomerMaster
-        Inherits T070CliMst
-    End Class
-
-    ''' <summary>
-    ''' 郵便局 (事業所) マスタ
-    ''' </summary>
-    Public Class T021Office
-
-        Public Function GetT021OfficeData(ByVal corCod As String, ByVal obsCod As String) As DataTable
-            Return Fill("SELECT * FROM T021Office WHERE CorCod = :cor AND OBsCod = :obs", "cor", corCod, "obs", obsCod)
-        End Function
-
-    End Class
-
-    ''' <summary>
-    ''' 料金後納・別納の承認顧客マスタ
-    ''' </summary>
-    Public Class T030CmnSpayCstmerMst
-
-        Public Shared Function FindByPrimaryKeyK(ByVal entCod As String, ByVal besCod As String) As DataTable
-            Return Fill("SELECT * FROM T030CmnSpayCstmerMst WHERE EntCod = :ent AND BEsCod = :bes", "ent", entCod, "bes", besCod)
-        End Function
-
-    End Class
-
 End Namespace

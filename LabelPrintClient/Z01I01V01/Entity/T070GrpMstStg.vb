@@ -1,13 +1,5 @@
 Namespace Z01I01V01.Entity
 
-    ''' <summary>ログインユーザマスタ</summary>
-    Public Class T070UsrLinMst
-    End Class
-
-    ''' <summary>ログイングループマスタ</summary>
-    Public Class T070GrpLinMst
-    End Class
-
     ''' <summary>
     ''' グループのマスタ利用設定 (master_type 1: 顧客, 2: 商品, 3: 記事。use_kbn 0: 全グループ共通)
     ''' </summary>
@@ -18,10 +10,6 @@ Namespace Z01I01V01.Entity
                             "member", member, "pc", pc, "grp", group, "type", masterType)
         End Function
 
-    End Class
-
-    ''' <summary>代引・郵便振替設定</summary>
-    Public Class T070PodStg
     End Class
 
 End Namespace
