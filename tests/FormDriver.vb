@@ -9,8 +9,9 @@ Public Class FormDriver
     Implements IDisposable
 
     Private ReadOnly m_Timer As New Timer With {.Interval = 50}
-    Private ReadOnly m_Handlers As New List(Of Func(Of Form, Boolean))
+    Private ReadOnly m_Handlers As New List(Of KeyValuePair(Of Type, Action(Of Form)))
     Private ReadOnly m_Handled As New HashSet(Of Form)
+    Private m_Failure As Exception
 
     ''' <summary>Texts of the message boxes shown, in order.</summary>
     Public ReadOnly Messages As New List(Of String)
@@ -26,11 +27,15 @@ Public Class FormDriver
 
     ''' <summary>Runs <paramref name="handle"/> on the next modal dialog of type T that opens.</summary>
     Public Sub OnDialog(Of T As Form)(ByVal handle As Action(Of T))
-        m_Handlers.Add(Function(f)
-                           If TypeOf f IsNot T Then Return False
-                           handle(CType(f, T))
-                           Return True
-                       End Function)
+        m_Handlers.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T),
+            Sub(f)
+                Try
+                    handle(CType(f, T))
+                Catch ex As Exception
+                    m_Failure = ex
+                    f.Close()
+                End Try
+            End Sub))
     End Sub
 
     Private Sub OnTick(sender As Object, e As EventArgs)
@@ -38,28 +43,22 @@ Public Class FormDriver
             If m_Handled.Contains(f) OrElse Not f.Visible Then Continue For
             If f.GetType().Name = "MessageBoxForm" Then
                 m_Handled.Add(f)
-                Messages.Add(String.Join(" ", Texts(f)))
-                f.DialogResult = If(Texts(f).Contains("Yes") OrElse Answer <> DialogResult.Yes, Answer, DialogResult.OK)
+                Dim buttons = f.GetType().GetField("msgbox_buttons", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f).ToString()
+                Messages.Add(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f).ToString())
+                f.DialogResult = If(buttons.Contains("Yes") OrElse Answer <> DialogResult.Yes, Answer, DialogResult.OK)
                 f.Close()
                 Return
             End If
-            For i As Integer = 0 To m_Handlers.Count - 1
-                If m_Handlers(i)(f) Then
-                    m_Handled.Add(f)
-                    m_Handlers.RemoveAt(i)
-                    Return
-                End If
-            Next
+            Dim i As Integer = m_Handlers.FindIndex(Function(h) h.Key.IsInstanceOfType(f))
+            If i >= 0 Then
+                Dim handle = m_Handlers(i).Value
+                m_Handled.Add(f)
+                m_Handlers.RemoveAt(i)
+                f.BeginInvoke(handle, f)
+                Return
+            End If
         Next
     End Sub
-
-    Private Shared Function Texts(ByVal c As Control) As List(Of String)
-        Dim list As New List(Of String) From {c.Text}
-        For Each child As Control In c.Controls
-            list.AddRange(Texts(child))
-        Next
-        Return list
-    End Function
 
     ''' <summary>Shows the form (its Load runs Initialize and InitializeForm) and lets it settle.</summary>
     Public Shared Function Open(Of T As Form)(ByVal form As T) As T
@@ -78,6 +77,7 @@ Public Class FormDriver
     Public Sub Dispose() Implements IDisposable.Dispose
         m_Timer.Stop()
         m_Timer.Dispose()
+        If m_Failure IsNot Nothing Then Throw New Exception("dialog handler failed", m_Failure)
     End Sub
 
 End Class

@@ -63,6 +63,7 @@ Public Class FrmConvenience
 
         Dim dtrUsrLinMst As DataRow
         dtrUsrLinMst = GetUsrLinMst()
+        If dtrUsrLinMst Is Nothing Then Return
         Dim strGoiraiFlg As String
         ' Any value other than "1", including an empty one, is treated as a separate sender.
         strGoiraiFlg = dtrUsrLinMst("goirai_same_flg").ToString()

@@ -69,6 +69,7 @@ Public Class FrmIttaigata : Inherits BaseSubForm
         MyBase.InitializeForm()
         Dim UsrLinMstRow As DataRow
         UsrLinMstRow = GetUsrLinMst()
+        If UsrLinMstRow Is Nothing Then Return
         If UsrLinMstRow("shiharai_kigen_flg").ToString() = "1" Then
             ' Setting Checked raises CheckedChanged, which enables the days box that the designer
             ' leaves disabled.
@@ -162,6 +163,11 @@ Public Class FrmIttaigata : Inherits BaseSubForm
             m_ExistedRecord = False
         Else
             m_ExistedRecord = True
+        End If
+        If rdoTAX_KBN_0.Checked = True Then
+            strSeikyutaxkbn = "0"
+        ElseIf rdoTAX_KBN_1.Checked = True Then
+            strSeikyutaxkbn = "1"
         End If
         ' Radio buttons in Panel4 exclude each other, and the designer checks _0, so normally one
         ' of the three visible codes is chosen. The hidden _3 is never read.

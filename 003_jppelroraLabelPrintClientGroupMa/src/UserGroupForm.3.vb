@@ -408,8 +408,7 @@ Partial Public Class UserGroupForm
     Private Sub initialGrpAfterPsw()
         panelGroupBottom.Enabled = True
         panelGroupTop.Enabled = False
-        ' Requires a selected group in cmbGroupNM; a null Value throws here.
-        txtGroupNM.Text = cmbGroupNM.Value.ToString()
+        txtGroupNM.Text = cmbGroupNM.Text
 
         flexUser.DataSource = service.GetUsrLinMst(SystemContext.ComMemberID, SystemContext.ComPcID, ControlComGetter(cmbGroupNM), "", "Group")
 

@@ -306,7 +306,7 @@ Partial Public Class UserGroupForm
                         Me.btnDelete.Enabled = True
                         Me.btnLogin.Enabled = True
 
-                        Me.txtLoginUserNM.Text = Me.cmbLoginUserNM.Value.ToString
+                        Me.txtLoginUserNM.Text = Me.cmbLoginUserNM.Text
 
                         '申請運賃コード
                         Dim dtMemberfar As DataTable = Me.service.GetMemberFarDicDataByLoginUserID(SystemContext.ComMemberID, SystemContext.ComPcID, ControlComGetter(cmbLoginUserNM))
@@ -378,7 +378,7 @@ Partial Public Class UserGroupForm
 
                         ' Same steps as the cmbLoginUserNM case. Both user tabs are enabled and
                         ' locked together.
-                        Me.txtLoginUserNM.Text = Me.cmbLoginUserNM.Value.ToString
+                        Me.txtLoginUserNM.Text = Me.cmbLoginUserNM.Text
 
                         '申請運賃コード
                         Dim dtMemberfar As DataTable = Me.service.GetMemberFarDicDataByLoginUserID(SystemContext.ComMemberID, SystemContext.ComPcID, ControlComGetter(cmbLoginUserNM))
@@ -640,7 +640,9 @@ Partial Public Class UserGroupForm
             InitializeUserGrid() 'User
 
             '4grpidの値は初期化gループコンポートcmbGroupNMの値に含みない時、cmbGroupNMsのドロップダウンリストのdfualtグループへセット
+            EventKilled = True
             cmbGroupNM.SelectedValue = SystemContext.LoginGroupID
+            EventKilled = False
             cmbGroupNM.SetFocus()
             txtGroupNM.Text = ""
 

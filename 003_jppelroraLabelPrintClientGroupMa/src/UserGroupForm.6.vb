@@ -68,6 +68,7 @@ Partial Public Class UserGroupForm
                         If gInstallMode = 1 Then
                             Me.retResult = LoginUserNM & "," & txtLoginUserNM.Text
                             Me.DialogResult = DialogResult.OK
+                            Me.Close()
                         Else
                             RefreshUserPage()
                         End If
@@ -147,6 +148,7 @@ Partial Public Class UserGroupForm
 
                 End If
             Catch ex As Exception
+                MessageBox.Show(MessageManger.GetMessage("E0742019013", "ログイングループ管理マスタ"), "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         Else
             'パスワード管理の場合
@@ -203,9 +205,8 @@ Partial Public Class UserGroupForm
     Private Sub btnClose_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
         If Me.gInstallMode = 1 Then
             Me.DialogResult = DialogResult.Cancel
-        Else
-            Me.Close()
         End If
+        Me.Close()
     End Sub
 
     ''' <summary>
@@ -429,9 +430,9 @@ Partial Public Class UserGroupForm
         '各パラメータ設定
         Dim form As New SubCliMstForm(projectId)
         '引継データ
-        Dim dr As Entity.CustomerMaster.ProductRow
+        Dim dr As New Entity.CustomerMaster.ProductRow
         '本体作成が完了()
-        form.showSubDialog(dr)
+        If form.showSubDialog(dr) <> DialogResult.OK Then Return
         Dim kokyaku_key_cd As String = Core.ReplaceNullValueAsString(dr.kokyaku_key_cd, "").Trim
         If kokyaku_key_cd <> String.Empty Then
             Me.txtKoKyakuData.Text = Core.ReplaceNullValueAsString(dr.kokyaku_key_cd, "").Trim

@@ -192,3 +192,16 @@ from (values
   ('エラー修正区分', '1:修正済み|2:警告|3:エラー'),
   ('都道府県区分', '01:北海道|02:青森県|03:岩手県|04:宮城県|05:秋田県|06:山形県|07:福島県|08:茨城県|09:栃木県|10:群馬県|11:埼玉県|12:千葉県|13:東京都|14:神奈川県|15:新潟県|16:富山県|17:石川県|18:福井県|19:山梨県|20:長野県|21:岐阜県|22:静岡県|23:愛知県|24:三重県|25:滋賀県|26:京都府|27:大阪府|28:兵庫県|29:奈良県|30:和歌山県|31:鳥取県|32:島根県|33:岡山県|34:広島県|35:山口県|36:徳島県|37:香川県|38:愛媛県|39:高知県|40:福岡県|41:佐賀県|42:長崎県|43:熊本県|44:大分県|45:宮崎県|46:鹿児島県|47:沖縄県')
 ) v(c, l), unnest(string_to_array(l, '|')) with ordinality u(x, o);
+
+-- part 003
+-- PC 02's far code (the first user registered in install mode needs one), the post office of the far code, and the
+-- postal COD product (yubin_sbt 1, daibiki 1) the far-code details show with its after-payment approval.
+insert into t070memberfardic values
+  ('0000000001', '02', '000001', 20000101, 99991231, 'テスト差出事業所', '00000', '00000', '', '', '0', now(), now(), '1', '1');
+insert into t021office (corcod, obscod, obsnme) values ('00000', '00000', '銀座郵便局'), ('00001', '00001', '東京中央郵便局');
+insert into t070convrnpslclacgopdt values
+  ('1', '0', '0', '1', '0', '0', '0', '0', '0', '0', '00201', '201', '', '');
+insert into t070memberfarpdtdic values
+  ('0000000001', '01', '000001', '201', 20000101, 99991231, '12345678', '00000001', '00000000', '00000000', '2', '1',
+   now(), now(), '1', '1');
+insert into t030cmnspaycstmermst values ('12345678', '00000001', '00001', '00001', '第123号', '20000101', '99991231');

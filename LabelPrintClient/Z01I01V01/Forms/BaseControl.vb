@@ -4,7 +4,7 @@ Imports jp.pelrora.LabelPrintClient.Z01I01V01.Utility
 Namespace Z01I01V01.Forms
 
     ''' <summary>
-    ''' 画面の入力コントロールの登録一覧 (登録したコントロールはフォーカスを離れるときに CheckItem で検査する)
+    ''' 画面の入力コントロールの登録一覧 (登録したコントロールはフォーカスを離れるときに CheckItem で検査し、誤りならフォーカスを戻す)
     ''' </summary>
     Public Class ControlList
         Inherits List(Of Control)
@@ -20,7 +20,7 @@ Namespace Z01I01V01.Forms
         Public Overloads Sub Add(ByVal item As Control)
             MyBase.Add(item)
             If TypeOf item Is CheckBoxEx OrElse TypeOf item Is RadioButtonEx Then InitialChecked(item) = CType(item, IControlEx).Value
-            If TypeOf item Is IControlEx Then AddHandler item.Validating, AddressOf m_Owner.OnControlValidating
+            If TypeOf item Is IControlEx Then AddHandler item.Leave, AddressOf m_Owner.OnControlLeave
         End Sub
     End Class
 
@@ -71,9 +71,9 @@ Namespace Z01I01V01.Forms
             Return True
         End Function
 
-        Friend Sub OnControlValidating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
-            If m_IsCheckGroup Then Return
-            If Not CheckItem(CType(sender, IControlEx)) Then e.Cancel = True
+        Friend Sub OnControlLeave(ByVal sender As Object, ByVal e As EventArgs)
+            If m_IsCheckGroup OrElse Disposing OrElse IsDisposed Then Return
+            If Not CheckItem(CType(sender, IControlEx)) Then BeginInvoke(New Action(AddressOf CType(sender, Control).Focus))
         End Sub
 
         ''' <summary>
