@@ -36,6 +36,12 @@ Namespace Z01I01V01.Biz
             Return table.Rows.Count > 0
         End Function
 
+        ''' <summary>発送予定データのユーザの差出事業所コードで判定する</summary>
+        Public Shared Function GetDaibikiKbnStandard(ByVal data As T070DpcPlnTrxHer.T070DpcPlnTrxData, ByRef cargoRow As DataRow, ByRef table As DataTable,
+                                                     ByRef matomeKbn As String, ByVal kind As GETKIND) As Boolean
+            Return GetDaibikiKbnStandardUser(data, BizCommonEx.FarCode(data), cargoRow, table, matomeKbn, kind)
+        End Function
+
     End Class
 
 End Namespace
