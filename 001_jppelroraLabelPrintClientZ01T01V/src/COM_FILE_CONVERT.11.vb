@@ -29,7 +29,7 @@ Partial Public Class COM_FILE_CONVERT
 
         ' 対象Noの取得
         Dim kosu = From row In dtKey
-                   Let no = CInt(row("no"))
+                   Let no = CInt(row("tmp_syuyaku_no"))
                    Where no > 0
                    Order By no
                    Select no
@@ -41,13 +41,13 @@ Partial Public Class COM_FILE_CONVERT
                 Select row
         ' ki lists each number that has at least one error row, and a number can repeat.
         Dim ki = From row In q
-                 Let err_no = CInt(row("no"))
+                 Let err_no = CInt(row("tmp_syuyaku_no"))
                  Order By err_no
                  Select err_no
 
         ' エラーデータ更新（同一Noのデータは全て対象）
         Dim q2 = From row In keyTable
-                 Let no = CInt(row("no"))
+                 Let no = CInt(row("tmp_syuyaku_no"))
                  Where ki.Contains(no)
                  Select row
         ' Every row in keyTable that shares a number with an error row is flagged, so a group
@@ -95,7 +95,7 @@ Partial Public Class COM_FILE_CONVERT
             ' dtKey again. Rows come ordered by kanri_no.
             Dim query = From row In dtKey
                         Let kanri_no = row("kanri_no").ToString()
-                        Let no = CInt(row("no"))
+                        Let no = CInt(row("tmp_syuyaku_no"))
                         Where no = i
                         Order By kanri_no
                         Select row
@@ -517,7 +517,7 @@ Partial Public Class COM_FILE_CONVERT
             ' Other patterns make no change.
             If m_argData_Ptn = "1" OrElse m_argData_Ptn = "2" Then
                 Dim q = From row In keyTable
-                        Where CBool(row("extract_flg"))
+                        Where CBool(row("has_warning"))
                         Select row
 
                 ' 対象データの数だけ処理
@@ -545,7 +545,7 @@ Partial Public Class COM_FILE_CONVERT
                     'データ取り込み対象の取込状況をクリアする
                     setParams.Clear()
                     ' Only the import status column is reset, and only for rows with
-                    ' extract_flg set.
+                    ' has_warning set.
                     setParams.Add("input_hojo_kbn", "2")
 
                     _entityService.UpdateTable(m_DataAccess, "T070DpcPlnTrxHer_3", setParams, whereParams)

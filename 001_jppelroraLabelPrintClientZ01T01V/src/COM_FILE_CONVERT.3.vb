@@ -176,8 +176,8 @@ Partial Public Class COM_FILE_CONVERT
 
             'bracketType
             Dim rowbracketType As String = Core.ReplaceNullValueAsString(BtblData("KAKOMI_KBN"), String.Empty)
-            If Not ConvertStringToEnumeration(rowbracketType, bracketType) Then
-                bracketType = BracketType.None
+            If Not ConvertStringToEnumeration(rowbracketType, _bracketType) Then
+                _bracketType = BracketType.None
             End If
 
             '改行
@@ -328,7 +328,7 @@ Partial Public Class COM_FILE_CONVERT
                                 ' The body read here is not added to originalDataString. Only
                                 ' the skipped header lines are.
                                 Dim buff As String = stream.ReadToEnd
-                                DataArrayList = CsvToArrayList1(buff, m_argKugiri, bracketType)
+                                DataArrayList = CsvToArrayList1(buff, m_argKugiri, _bracketType)
                             Else
 
                                 While stream.Peek() > -1
@@ -706,40 +706,40 @@ Partial Public Class COM_FILE_CONVERT
 
             '集約番号（全件）
             Dim Normal_Values = From row In keyTable.AsEnumerable()
-                                Let syuyakuNo = CInt(Core.ReplaceNullValueAsLong(row("SYUYAKU_NO"), 0))
+                                Let syuyakuNo = CInt(Core.ReplaceNullValueAsLong(row("tmp_syuyaku_no"), 0))
                                 Where syuyakuNo > 0
                                 Order By syuyakuNo
                                 Select syuyakuNo
 
             '集約番号（警告のみ）
             Dim Warning_Values = From row In keyTable.AsEnumerable()
-                                 Let warningFlg = Convert.ToBoolean(row("WARNING_FLG"))
-                                 Let errorFlg = Convert.ToBoolean(row("ERROR_FLG"))
-                                 Let syuyakuNo = CInt(Core.ReplaceNullValueAsLong(row("SYUYAKU_NO"), 0))
+                                 Let warningFlg = Convert.ToBoolean(row("has_warning"))
+                                 Let errorFlg = Convert.ToBoolean(row("has_error"))
+                                 Let syuyakuNo = CInt(Core.ReplaceNullValueAsLong(row("tmp_syuyaku_no"), 0))
                                  Where warningFlg AndAlso Not errorFlg
                                  Select syuyakuNo
 
             'エラー行
             Dim Error_Items = From row In keyTable.AsEnumerable()
-                              Let errorFlg = Convert.ToBoolean(row("ERROR_FLG"))
+                              Let errorFlg = Convert.ToBoolean(row("has_error"))
                               Where errorFlg
                               Select row
 
             '集約番号（エラー）
             Dim Error_Values = From row In Error_Items
-                               Let syuyakuNo = CInt(Core.ReplaceNullValueAsLong(row("SYUYAKU_NO"), 0))
+                               Let syuyakuNo = CInt(Core.ReplaceNullValueAsLong(row("tmp_syuyaku_no"), 0))
                                Order By syuyakuNo
                                Select syuyakuNo
 
             ' The queries above run lazily here, so they see keyTable after all updates.
-            ' WARNING_FLG and ERROR_FLG must not be DBNull, or Convert.ToBoolean throws. A
+            ' has_warning and has_error must not be DBNull, or Convert.ToBoolean throws. A
             ' group with any error row is left out. For example, groups {1,2,3} with an error
             ' in 2 give a count of 2.
             Dim Normal_Nos = Normal_Values.Except(Error_Values).Distinct()
 
             m_Normal_Cnt = Normal_Nos.Count()
 
-            ' Warning rows that have no error are counted by distinct SYUYAKU_NO, including 0.
+            ' Warning rows that have no error are counted by distinct tmp_syuyaku_no, including 0.
             ' The same group can count as both normal and warning.
             m_Warning_Cnt = Warning_Values.Distinct().Count()
 

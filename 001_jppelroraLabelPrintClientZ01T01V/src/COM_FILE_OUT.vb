@@ -87,9 +87,9 @@ Partial Public Class COM_FILE_OUT
                 ' (member ID, PC ID, login user ID), or the indexing below throws out of the
                 ' constructor. Only the signed-in values are trimmed, so an entry with stray
                 ' spaces never matches.
-                If value.Split(CChar(",")).Item(0).Equals(SystemContext.ComMemberID.Trim()) Then
-                    If value.Split(CChar(",")).Item(1).Equals(SystemContext.ComPcID.Trim()) Then
-                        If value.Split(CChar(",")).Item(2).Equals(SystemContext.LoginUserID.Trim()) Then
+                If value.Split(CChar(","))(0).Equals(SystemContext.ComMemberID.Trim()) Then
+                    If value.Split(CChar(","))(1).Equals(SystemContext.ComPcID.Trim()) Then
+                        If value.Split(CChar(","))(2).Equals(SystemContext.LoginUserID.Trim()) Then
                             SyukaSakiUser = True
                             Exit For
                         End If

@@ -136,11 +136,12 @@ Partial Public Class DataImportExportForm
 
 
         'Excel使用確認
-        If (System.Type.GetTypeFromProgID("Excel.Application") Is Nothing) Then
-            ' GetTypeFromProgID only tells whether Excel is registered on this machine; it does
-            ' not start Excel.
+        Try
+            ' CreateObject finds Excel through its ProgID and throws when none is registered.
+            CreateObject("Excel.Application")
+        Catch ex As Exception
             IsExcelInstall = False 'Excelが存在しない場合
-        End If
+        End Try
 
         '画面共通システム
         fnc = New LabelPrintQueries

@@ -52,6 +52,21 @@ Namespace Z01I01V01.Entity
                         "member", SystemContext.ComMemberID, "pc", SystemContext.ComPcID, "grp", GroupKey(group), "usr", user)
         End Function
 
+
+        ''' <summary>顧客コード (または顧客連番) の顧客 (無ければ Nothing)。コードが空ならユーザのすべての顧客</summary>
+        Public Shared Function FindByPrimaryKey(ByVal code As String) As DataTable
+            Dim table As DataTable = Fill("SELECT * FROM T070CliMst WHERE com_member_id = :member AND com_pc_id = :pc AND login_group_id = :grp" &
+                                          " AND login_user_id = :usr AND del_kbn = '0' AND (:cd = '' OR kokyaku_key_cd = :cd OR CAST(kokyaku_long_seq AS text) = :cd)" &
+                                          " ORDER BY kokyaku_key_cd", "member", SystemContext.ComMemberID, "pc", SystemContext.ComPcID,
+                                          "grp", GroupKey(SystemContext.LoginGroupID), "usr", SystemContext.LoginUserID, "cd", If(code, String.Empty))
+            Return If(table.Rows.Count > 0 OrElse String.IsNullOrEmpty(code), table, Nothing)
+        End Function
+
+        ''' <summary>ログイン中のユーザの、用途の顧客コードの顧客</summary>
+        Public Shared Function GetKokyakuData(ByVal key As String, ByVal projectId As String, ByVal dba As DataAccess) As DataTable
+            Return GetKokyakuDataByID(key, SystemContext.LoginUserID, SystemContext.LoginGroupID, projectId, dba)
+        End Function
+
     End Class
 
 End Namespace

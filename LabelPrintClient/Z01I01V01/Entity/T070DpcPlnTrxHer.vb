@@ -1,3 +1,4 @@
+Imports jp.pelrora.LabelPrintClient.Z01I01V01.Configuration
 Namespace Z01I01V01.Entity
 
     ''' <summary>
@@ -61,6 +62,97 @@ Namespace Z01I01V01.Entity
         Public Structure T070DpcPlnTrxData
             Public Head As HeadRow
         End Structure
+
+
+        ''' <summary>キーと取込で付ける列 (項目の一覧に入れない)</summary>
+        Friend Shared ReadOnly KeyColumns As String() = {"com_member_id", "com_pc_id", "login_group_id", "login_user_id", "kanri_no", "meisai_no",
+                                                         "meisai_eda_no", "toroku_ymd", "koshin_ymd", "koshin_login_group_id", "koshin_login_user_id",
+                                                         "del_kbn", "torikomi_syori_kbn"}
+
+        ''' <summary>表の、キーと取込で付ける列を除いた列名</summary>
+        Friend Shared Function ColumnsOf(ByVal table As String) As List(Of String)
+            Return Fill("SELECT * FROM " & table & " WHERE 1 = 0").Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName).
+                   Where(Function(c) Not KeyColumns.Contains(c)).ToList()
+        End Function
+
+        Private Shared _part1, _part2, _part3 As List(Of String)
+
+        ''' <summary>ヘッダ 1 の項目の列名</summary>
+        Public Shared ReadOnly Property PlnTrxHerPart1 As List(Of String)
+            Get
+                If _part1 Is Nothing Then _part1 = ColumnsOf("T070DpcPlnTrxHer_1")
+                Return _part1
+            End Get
+        End Property
+
+        ''' <summary>ヘッダ 2 の項目の列名</summary>
+        Public Shared ReadOnly Property PlnTrxHerPart2 As List(Of String)
+            Get
+                If _part2 Is Nothing Then _part2 = ColumnsOf("T070DpcPlnTrxHer_2")
+                Return _part2
+            End Get
+        End Property
+
+        ''' <summary>ヘッダ 3 の項目の列名</summary>
+        Public Shared ReadOnly Property PlnTrxHerPart3 As List(Of String)
+            Get
+                If _part3 Is Nothing Then _part3 = ColumnsOf("T070DpcPlnTrxHer_3")
+                Return _part3
+            End Get
+        End Property
+
+        ''' <summary>ヘッダ n の行 (ログイン中の会員・PC。where は "AND ..." の条件で、ヘッダ 1～3 を表名で使える。from は ",表" の追加)</summary>
+        Private Shared Function GetHer(ByVal n As Integer, ByVal dba As Byd.Connection.DataAccess, ByVal where As String, ByVal from As String) As DataTable
+            Dim keys As String = " AND {0}.com_member_id = {1}.com_member_id AND {0}.com_pc_id = {1}.com_pc_id AND {0}.login_group_id = {1}.login_group_id" &
+                                 " AND {0}.login_user_id = {1}.login_user_id AND {0}.kanri_no = {1}.kanri_no AND {0}.meisai_no = {1}.meisai_no" &
+                                 " AND {0}.meisai_eda_no = {1}.meisai_eda_no"
+            Return FillWith(dba, "SELECT T070DpcPlnTrxHer_" & n & ".* FROM T070DpcPlnTrxHer_1, T070DpcPlnTrxHer_2, T070DpcPlnTrxHer_3 " & from &
+                            " WHERE T070DpcPlnTrxHer_1.com_member_id = :member AND T070DpcPlnTrxHer_1.com_pc_id = :pc" &
+                            String.Format(keys, "T070DpcPlnTrxHer_2", "T070DpcPlnTrxHer_1") & String.Format(keys, "T070DpcPlnTrxHer_3", "T070DpcPlnTrxHer_1") &
+                            " " & where & " ORDER BY T070DpcPlnTrxHer_1.kanri_no, T070DpcPlnTrxHer_1.meisai_no, T070DpcPlnTrxHer_1.meisai_eda_no",
+                            "member", SystemContext.ComMemberID, "pc", SystemContext.ComPcID)
+        End Function
+
+        Public Shared Function GetT070DpcPlnTrxHerData1(ByVal dba As Byd.Connection.DataAccess, ByVal where As String, ByVal from As String) As DataTable
+            Return GetHer(1, dba, where, from)
+        End Function
+
+        Public Shared Function GetT070DpcPlnTrxHerData2(ByVal dba As Byd.Connection.DataAccess, ByVal where As String, ByVal from As String) As DataTable
+            Return GetHer(2, dba, where, from)
+        End Function
+
+        Public Shared Function GetT070DpcPlnTrxHerData3(ByVal dba As Byd.Connection.DataAccess, ByVal where As String, ByVal from As String) As DataTable
+            Return GetHer(3, dba, where, from)
+        End Function
+
+        ''' <summary>行の発送予定 (管理番号) の列を更新する (where は追加の条件 " AND ...")</summary>
+        Friend Shared Sub UpdateHead(ByVal dba As Byd.Connection.DataAccess, ByVal table As String, ByVal setClause As String, ByVal where As String, ByVal row As DataRow, ParamArray values() As Object)
+            Dim parameters As New List(Of Object)(values)
+            parameters.AddRange({"member", row("com_member_id"), "pc", row("com_pc_id"), "grp", row("login_group_id"), "usr", row("login_user_id"), "kanri", row("kanri_no")})
+            Execute(dba, "UPDATE " & table & " SET " & setClause & " WHERE com_member_id = :member AND com_pc_id = :pc AND login_group_id = :grp" &
+                    " AND login_user_id = :usr AND kanri_no = :kanri" & where, parameters.ToArray())
+        End Sub
+
+        ''' <summary>荷物の金額 (明細の金額の合計)</summary>
+        Public Shared Sub UpdateHeadData_2_nimotsuamn(ByVal dba As Byd.Connection.DataAccess, ByVal amount As Decimal, ByVal row As DataRow)
+            UpdateHead(dba, "T070DpcPlnTrxHer_2", "nimotsu_amn = CAST(:amn AS numeric)", "", row, "amn", amount)
+        End Sub
+
+        ''' <summary>資材の金額 (請求の消費税額)</summary>
+        Public Shared Sub UpdateHeadData_3_shizaiamt(ByVal dba As Byd.Connection.DataAccess, ByVal amount As Decimal, ByVal row As DataRow)
+            UpdateHead(dba, "T070DpcPlnTrxHer_3", "shizai_amn = CAST(:amn AS numeric)", "", row, "amn", amount)
+        End Sub
+
+        ''' <summary>出店者 (支店) の顧客をご依頼主にする</summary>
+        Public Shared Sub UpdateHeadData_1_branch(ByVal dba As Byd.Connection.DataAccess, ByVal kokyaku As DataTable, ByVal kanriNo As String)
+            Dim k As DataRow = kokyaku.Rows(0)
+            Execute(dba, "UPDATE T070DpcPlnTrxHer_1 SET goirai_kokyaku_key_cd = :cd, goirai_kokyaku_zip = :zip, goirai_kokyaku_adr1 = :adr1," &
+                    " goirai_kokyaku_adr2 = :adr2, goirai_kokyaku_adr3 = :adr3, goirai_kokyaku1_nm = :nm1, goirai_kokyaku2_nm = :nm2, goirai_kokyaku_tel = :tel" &
+                    " WHERE com_member_id = :member AND com_pc_id = :pc AND login_group_id = :grp AND login_user_id = :usr AND kanri_no = :kanri",
+                    "cd", k("kokyaku_key_cd"), "zip", k("kokyaku_zip"), "adr1", k("kokyaku_adr1"), "adr2", k("kokyaku_adr2"), "adr3", k("kokyaku_adr3"),
+                    "nm1", k("kokyaku1_nm"), "nm2", k("kokyaku2_nm"), "tel", k("kokyaku_tel"), "member", SystemContext.ComMemberID,
+                    "pc", SystemContext.ComPcID, "grp", SystemContext.LoginGroupID, "usr", SystemContext.LoginUserID, "kanri", kanriNo)
+        End Sub
 
     End Class
 

@@ -4,6 +4,14 @@ Namespace Z01I01V01.Entity
 
     ''' <summary>会員支店連携台帳</summary>
     Public Class T070MemberBchShpLnkageDic
+
+        ''' <summary>ログイン中のユーザの支店連携 (本日有効、連携店連番順)</summary>
+        Public Function GetT070MemberBchShpLnkageDicData() As DataTable
+            Return Fill("SELECT * FROM T070MemberBchShpLnkageDic WHERE com_member_id = :member AND com_pc_id = :pc AND login_user_id = :usr" &
+                        " AND apl_stt_ymd <= :today AND apl_tmt_ymd >= :today ORDER BY lin_shop_seq",
+                        "member", SystemContext.ComMemberID, "pc", SystemContext.ComPcID, "usr", SystemContext.LoginUserID, "today", Today())
+        End Function
+
     End Class
 
 End Namespace
