@@ -195,12 +195,12 @@ Partial Public Class COM_FILE_CONVERT
     End Function
 
     ''' <summary>
-    ''' 項目表の行から、値の表 (ItemNewDataTable_URTA と同じ列) の1行分の値を作る。最後の要素は取込行の値の位置 (CHECK_S)
+    ''' 項目表の行から、値の表 (ItemNewDataTable_URTA と同じ列) の1行分の値を作る (空は Nothing)。最後の要素は取込行の値の位置 (CHECK_S)
     ''' </summary>
     Private Function ReturnItem(ByVal row As DataRow) As String()
         Dim values As New List(Of String)
         For Each column As DataColumn In ItemNewDataTable_URTA.Columns
-            values.Add(If(row.Table.Columns.Contains(column.ColumnName), Core.ReplaceNullValueAsString(row(column.ColumnName), String.Empty), String.Empty))
+            values.Add(If(row.Table.Columns.Contains(column.ColumnName) AndAlso Not IsDBNull(row(column.ColumnName)), row(column.ColumnName).ToString(), Nothing))
         Next
         values.Add(Core.ReplaceNullValueAsString(row("CHECK_S"), String.Empty))
         Return values.ToArray()

@@ -576,6 +576,7 @@ Partial Public Class COM_FILE_CONVERT
         ' order in which a consumer enumerating the array sees them.
         _dateFormatArray = New String() {"yyyyMMdd", "yyyy/MM/dd", "yyMMdd", "yy/MM/dd", "MMdd", "MM/dd", "yyyyMMddHHmmss", "yyyy/MM/dd HH:mm:ss"}
         _correctCodeArray = New String() {"601", "603", "605"}
+        _DateFormatItemList = LabelPrintQueries._DateFormatItemList
         DaibikiShinadaiMatomeLimit = Nothing
 
         ' The limit is read from setting group "56", entry "5". The entry's text must hold at

@@ -192,3 +192,65 @@ from (values
   ('エラー修正区分', '1:修正済み|2:警告|3:エラー'),
   ('都道府県区分', '01:北海道|02:青森県|03:岩手県|04:宮城県|05:秋田県|06:山形県|07:福島県|08:茨城県|09:栃木県|10:群馬県|11:埼玉県|12:千葉県|13:東京都|14:神奈川県|15:新潟県|16:富山県|17:石川県|18:福井県|19:山梨県|20:長野県|21:岐阜県|22:静岡県|23:愛知県|24:三重県|25:滋賀県|26:京都府|27:大阪府|28:兵庫県|29:奈良県|30:和歌山県|31:鳥取県|32:島根県|33:岡山県|34:広島県|35:山口県|36:徳島県|37:香川県|38:愛媛県|39:高知県|40:福岡県|41:佐賀県|42:長崎県|43:熊本県|44:大分県|45:宮崎県|46:鹿児島県|47:沖縄県')
 ) v(c, l), unnest(string_to_array(l, '|')) with ordinality u(x, o);
+
+-- part 001
+-- import filters (io_kbn 1) of member 0000000001 / PC 01, one per data pattern 1-6 as delimited text and one
+-- fixed-length; layout rows: item_pos = column (text) or 1-based byte position (fixed, with item_len); field_type
+-- 1 text, 2 number, 3 date; check_s -1 = not read from the file
+insert into t070mststginpoupher (com_member_id, com_pc_id, data_nm, io_kbn, data_type, data_ptn, file_path, format_sbt,
+  data_form, header_umu, colheader_line_cnt, rec_len, kugiri_kbn, custom_separator, kakomi_kbn, kaigyo_kbn, charset,
+  todokesaki_upd_kbn, goirainushi_upd_kbn, syukasaki_upd_kbn, shohin_upd_kbn, yuubin_sbt_trs_kbn, weight_unit,
+  torikomi_cnd_kbn, output_meisai, number_boxed_kbn) values
+  ('0000000001', '01', '発送予定CSV', '1', '1', '1', '', '0', '1', '1', 1, null, '1', null, '1', '1', '1', '0', '0', '0', '0', '0', '2', '0', '0', '0'),
+  ('0000000001', '01', '発送履歴TSV', '1', '1', '2', '', '0', '1', '1', 1, null, '2', null, '0', '1', '3', '0', '0', '0', '0', '0', '2', '0', '0', '0'),
+  ('0000000001', '01', '顧客CSV', '1', '1', '3', '', '0', '1', '1', 1, null, '1', null, '1', '1', '3', '0', '0', '0', '0', '0', '2', '0', '0', '0'),
+  ('0000000001', '01', '商品CSV', '1', '1', '4', '', '0', '1', '1', 1, null, '3', null, '2', '1', '1', '0', '0', '0', '0', '0', '2', '0', '0', '0'),
+  ('0000000001', '01', '記事CSV', '1', '1', '5', '', '0', '1', '0', 0, null, '4', '|', '0', '1', '3', '0', '0', '0', '0', '0', '2', '0', '0', '0'),
+  ('0000000001', '01', '届け先グループCSV', '1', '1', '6', '', '0', '1', '1', 1, null, '1', null, '1', '1', '3', '0', '0', '0', '0', '0', '2', '0', '0', '0'),
+  ('0000000001', '01', '商品固定長', '1', '1', '4', '', '0', '3', '0', 0, 40, null, null, '0', '1', '1', '0', '0', '0', '0', '0', '2', '0', '0', '0');
+insert into t070mststginpoupbdw (com_member_id, com_pc_id, data_nm, io_kbn, data_type, data_ptn, renban, order_no,
+  field_nm, field_janm, table_nm, item_pos, item_len, field_type, field_size_sys, field_size_deci, check_not_null,
+  check_repeat, trim_kbn, def_value, check_s)
+select '0000000001', '01', f, '1', '1', p, r, r, n, j, t, pos, len, ty, sz, 0, nn, rp, '1', d, case when pos is null then '-1' end
+from (values
+  ('発送予定CSV', '1', 1, 'okyakusama_kanri_no', 'お客様管理番号', '出荷予定トラン', 1, null, '1', 20, '1', '0', null),
+  ('発送予定CSV', '1', 2, 'haisoyoteidd_ymd', '発送予定日', '出荷予定トラン', 2, null, '3', 8, '0', '0', null),
+  ('発送予定CSV', '1', 3, 'todoke_kokyaku_zip', 'お届け先郵便番号', '出荷予定トラン', 3, null, '1', 8, '1', '0', null),
+  ('発送予定CSV', '1', 4, 'todoke_kokyaku_adr1', 'お届け先住所1', '出荷予定トラン', 4, null, '1', 40, '1', '0', null),
+  ('発送予定CSV', '1', 5, 'todoke_kokyaku1_nm', 'お届け先名1', '出荷予定トラン', 5, null, '1', 40, '1', '0', null),
+  ('発送予定CSV', '1', 6, 'todoke_kokyaku_tel', 'お届け先電話番号', '出荷予定トラン', 6, null, '1', 13, '0', '0', null),
+  ('発送予定CSV', '1', 7, 'shohin_nm', '品名', '出荷予定トラン', 7, null, '1', 50, '0', '0', null),
+  ('発送予定CSV', '1', 8, 'shohin_suryo', '数量', '出荷予定トラン', 8, null, '2', 5, '0', '0', null),
+  ('発送履歴TSV', '2', 1, 'okyakusama_kanri_no', 'お客様管理番号', '出荷予定トラン', 1, null, '1', 20, '1', '0', null),
+  ('発送履歴TSV', '2', 2, 'haisoyoteidd_ymd', '発送予定日', '出荷予定トラン', 2, null, '3', 8, '0', '0', null),
+  ('発送履歴TSV', '2', 3, 'todoke_kokyaku_zip', 'お届け先郵便番号', '出荷予定トラン', 3, null, '1', 8, '1', '0', null),
+  ('発送履歴TSV', '2', 4, 'todoke_kokyaku_adr1', 'お届け先住所1', '出荷予定トラン', 4, null, '1', 40, '1', '0', null),
+  ('発送履歴TSV', '2', 5, 'todoke_kokyaku1_nm', 'お届け先名1', '出荷予定トラン', 5, null, '1', 40, '1', '0', null),
+  ('発送履歴TSV', '2', 6, 'todoke_kokyaku_tel', 'お届け先電話番号', '出荷予定トラン', 6, null, '1', 13, '0', '0', null),
+  ('顧客CSV', '3', 1, 'kokyaku_key_cd', '顧客コード', 'T070CliMst', 1, null, '1', 20, '1', '1', null),
+  ('顧客CSV', '3', 2, 'kokyaku1_nm', '顧客名1', 'T070CliMst', 2, null, '1', 40, '1', '0', null),
+  ('顧客CSV', '3', 3, 'kokyaku_zip', '郵便番号', 'T070CliMst', 3, null, '1', 8, '1', '0', null),
+  ('顧客CSV', '3', 4, 'kokyaku_adr1', '住所1', 'T070CliMst', 4, null, '1', 40, '1', '0', null),
+  ('顧客CSV', '3', 5, 'kokyaku_tel', '電話番号', 'T070CliMst', 5, null, '1', 13, '0', '0', null),
+  ('顧客CSV', '3', 6, 'kokyaku_otodoke_sbt', 'お届け先', 'T070CliMst', null, null, '1', 1, '0', '0', '1'),
+  ('商品CSV', '4', 1, 'shohin_cd', '商品コード', 'T070PdtMst', 1, null, '1', 20, '1', '1', null),
+  ('商品CSV', '4', 2, 'shohin_nm', '商品名', 'T070PdtMst', 2, null, '1', 50, '1', '0', null),
+  ('商品CSV', '4', 3, 'shohin_jyuryo', '重量', 'T070PdtMst', 3, null, '2', 6, '0', '0', null),
+  ('商品CSV', '4', 4, 'shohin_tanka', '単価', 'T070PdtMst', 4, null, '2', 8, '0', '0', null),
+  ('記事CSV', '5', 1, 'kiji_cd', '記事コード', 'T070AtcMst', 1, null, '1', 10, '1', '1', null),
+  ('記事CSV', '5', 2, 'kiji_nm', '記事名', 'T070AtcMst', 2, null, '1', 40, '1', '0', null),
+  ('届け先グループCSV', '6', 1, 'todoke_group_cd', '届け先グループコード', 'T070GrpDlivryPlcMst', 1, null, '1', 10, '1', '0', null),
+  ('届け先グループCSV', '6', 2, 'todoke_group_nm', '届け先グループ名', 'T070GrpDlivryPlcMst', 2, null, '1', 40, '0', '0', null),
+  ('届け先グループCSV', '6', 3, 'kokyaku_long_cd', '顧客コード', 'T070GrpDlivryPlcMst', 3, null, '1', 20, '0', '0', null),
+  ('商品固定長', '4', 1, 'shohin_cd', '商品コード', 'T070PdtMst', 1, 10, '1', 10, '1', '1', null),
+  ('商品固定長', '4', 2, 'shohin_nm', '商品名', 'T070PdtMst', 11, 20, '1', 20, '1', '0', null),
+  ('商品固定長', '4', 3, 'shohin_tanka', '単価', 'T070PdtMst', 31, 10, '2', 8, '0', '0', null)
+) v(f, p, r, n, j, t, pos, len, ty, sz, nn, rp, d);
+-- code conversion and import conditions used by the shipment filter
+insert into t070mstconvrncod values
+  ('0000000001', '01', '発送予定CSV', 'yubin_sbt', 'P', '0');
+insert into t070mstcndcaptur values
+  ('0000000001', '01', '発送予定CSV', 1, 1, 999999, 99999, '0', '');
+-- settings the import reads: 56 = amount limits (entry 5: the cash-on-delivery summary limit in constant01)
+insert into t070sigstgmst (sys_code_id, code_no, code_nm, constant01) values
+  ('56', '5', '代引まとめ上限金額', '300000');

@@ -19,6 +19,8 @@ Namespace Z01I01V01.Entity
         End Enum
 
         Private ReadOnly _programId As String
+        ''' <summary>このインスタンスがロックを作ったとき True</summary>
+        Private _created As Boolean
 
         Public Sub New(ByVal programId As String)
             _programId = programId
@@ -38,10 +40,13 @@ Namespace Z01I01V01.Entity
         Public Sub CreateLockFile()
             Execute(Nothing, "INSERT INTO T070XclCtl (program_id, lock_kbn, machine_id, login_user_id, lock_time) VALUES (:id, '1', :machine, :usr, now())",
                     "id", _programId, "machine", Environment.MachineName, "usr", SystemContext.LoginUserID)
+            _created = True
         End Sub
 
-        ''' <summary>自分のロックを外す</summary>
+        ''' <summary>このインスタンスが作ったロックを外す (ほかのユーザのロックは残す)</summary>
         Public Sub DeleteLockFile()
+            If Not _created Then Return
+            _created = False
             Execute(Nothing, "DELETE FROM T070XclCtl WHERE program_id = :id AND machine_id = :machine AND login_user_id = :usr",
                     "id", _programId, "machine", Environment.MachineName, "usr", SystemContext.LoginUserID)
         End Sub
