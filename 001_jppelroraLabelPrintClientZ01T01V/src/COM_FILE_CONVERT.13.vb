@@ -581,7 +581,7 @@ Partial Public Class COM_FILE_CONVERT
         ' Field names match trimmed and case-insensitive.
         fieldName = fieldName.Trim.ToLower
         Dim row As DataRow = checkConditionTable.AsEnumerable().FirstOrDefault( _
-            Function(fields As DataRow) fields IsNot Nothing AndAlso fields("FIELD_NAME").ToString.Trim.ToLower = fieldName)
+            Function(fields As DataRow) fields IsNot Nothing AndAlso fields("FIELD_NM").ToString.Trim.ToLower = fieldName)
         Dim isFindData As Boolean
         If row IsNot Nothing Then
             Dim intoIndex As Integer = -1

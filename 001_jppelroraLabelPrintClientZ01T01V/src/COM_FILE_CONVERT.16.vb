@@ -194,7 +194,7 @@ Partial Public Class COM_FILE_CONVERT
         strSyukkaYMD = ApplyTorikomiConditionDate(m_Syukka_sel, m_argSyukkaYMD, checkConditionTable, "syukka_kigen_ymd", importDataList)
         SetItemValueToArrayList("syukka_kigen_ymd", strSyukkaYMD, checkConditionTable, importDataList)
         'Arrival date
-        strTocyakuYMD = ApplyTorikomiConditionDate(m_Toutyaku_sel, m_argSyukkaYMD, checkConditionTable, "tochaku_kigen_ymd", importDataList)
+        strTocyakuYMD = ApplyTorikomiConditionDate(m_Toutyaku_sel, m_argToutyakuYMD, checkConditionTable, "tochaku_kigen_ymd", importDataList)
         SetItemValueToArrayList("tochaku_kigen_ymd", strTocyakuYMD, checkConditionTable, importDataList)
 
         ' This runs after the code conversions and master overrides, so selections 0 and 3

@@ -243,7 +243,7 @@ Partial Public Class COM_FILE_CONVERT
         If String.IsNullOrEmpty(SystemContext.LoginGroupID.Trim) Then
             paramYubin.login_group_id = String.Empty.PadRight(30, "Z"c)
         Else
-            paramYubin.login_group_id = SystemContext.LoginUserID
+            paramYubin.login_group_id = SystemContext.LoginGroupID
         End If
         paramYubin.login_user_id = SystemContext.LoginUserID
         paramYubin.yubin_sbt = Utility.Core.ReplaceNullValueAsString(h1("yubin_sbt"), String.Empty).Trim

@@ -1627,6 +1627,7 @@ Partial Public Class COM_FILE_CONVERT
                     dtDpcTran = T070DpcPlnTrxBDw.GetT070DpcPlnTrxBDwData(cn, strWhere, "")
 
                     For Each drDpc As DataRow In dtDpcTran.Rows
+                        dblDtlSeikyuAmn = 0
 
                         ' The amount is quantity times price, e.g. 3 × 1,200 = 3,600. It is
                         ' recomputed and stored only when both are non-zero.
