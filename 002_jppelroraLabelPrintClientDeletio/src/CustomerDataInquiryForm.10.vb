@@ -21,11 +21,9 @@ Partial Public Class CustomerDataInquiryForm
         Dim column_xml_id As String = "420107M01P01V01_" & m_startMode.ToString()
 
         ' モード
-        If m_startMode.Equals(0) AndAlso SyukaSakiUser Then
-            ' Only start mode 0 gets a separate settings ID for shipping-destination users,
-            ' because only that mode varies its hidden columns by user type (saki_login_user_nm
-            ' and moto_login_user_nm). For example, mode 0 gives "420107M01P01V01_0", or
-            ' "420107M01P01V01_0_1" for a destination user, and mode 2 gives "420107M01P01V01_2".
+        If SyukaSakiUser Then
+            ' Destination users keep their own layout, under the same ID that InitializeGrid loads:
+            ' "420107M01P01V01_<mode>_1".
             column_xml_id += "_1"
         End If
 

@@ -75,7 +75,7 @@ Partial Public Class CustomerDataInquiryForm
 
                 PrintFlg = True
 
-                m_DaibikiMatome = ConsolidatedShipmentFunctions.GetDaibikiMatome(m_startMode)
+                m_DaibikiMatome = ShipmentSearchFunctions.GetDaibikiMatome(m_startMode)
 
                 '「グルーピング情報」または「個装単位」の単位が内部データより変化した際
                 isGroupValid = Me.CheckGroup

@@ -18,7 +18,7 @@ Partial Public Class CustomerDataInquiryForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     Private Sub btnClear_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnClear.Click
-        ClearControlsValue(GroupKey.Label)
+        ClearControlsValue(GroupKey.LIST)
     End Sub
 
     ''' <summary>

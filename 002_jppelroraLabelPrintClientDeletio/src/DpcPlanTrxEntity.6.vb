@@ -4,7 +4,6 @@ Imports jp.pelrora.LabelPrintClient.Z01I01V01.Utility
 Imports jp.pelrora.LabelPrintClient.Z01I01V01.Configuration
 Imports jp.pelrora.LabelPrintClient.Z01I01V01.Entity
 Imports System.Data.SqlClient
-Imports System.Data.SqlDbType
 Imports System.Collections.Generic
 Imports jp.pelrora.LabelPrintClient.Z01I01V01.Common
 Imports C1.Win.C1FlexGrid

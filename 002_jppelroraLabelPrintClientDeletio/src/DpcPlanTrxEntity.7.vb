@@ -318,7 +318,7 @@ Partial Public Class DpcPlanTrxEntity
                         parms2.Add("sonota_amn", YuPackUnchinResult.Sonota_amn)
                         parms2.Add("unchinshohizei_amn", YuPackUnchinResult.unchinshohizei_amn)
                         parms2.Add("ryosyu_amn", YuPackUnchinResult.Ryosyu_amn)
-                        Entity.DpcPlanTrxHeader.UpdateTable(DataAccess.GetInstance, "T070DpcPlnTrxHer_3", parms2, parms)
+                        UpdateTable(DataAccess.GetInstance, "T070DpcPlnTrxHer_3", parms2, parms)
                         argSuccess = argSuccess + 1
                     Else
                         ' A failed calculation writes zero to every amount instead of leaving the
@@ -335,7 +335,7 @@ Partial Public Class DpcPlanTrxEntity
                         parms2.Add("sonota_amn", 0)
                         parms2.Add("unchinshohizei_amn", 0)
                         parms2.Add("ryosyu_amn", 0)
-                        Entity.DpcPlanTrxHeader.UpdateTable(DataAccess.GetInstance, "T070DpcPlnTrxHer_3", parms2, parms)
+                        UpdateTable(DataAccess.GetInstance, "T070DpcPlnTrxHer_3", parms2, parms)
                         argError = argError + 1
                     End If
 
@@ -367,8 +367,8 @@ Partial Public Class DpcPlanTrxEntity
                             ' written to _3. parms2 is still empty when this branch starts,
                             ' because only the parcel branch fills it.
                             parms2.Add("shikii_jyuryo", YubinUnchinResult.sikichi_jyuryo_amn)
-                            Entity.DpcPlanTrxHeader.UpdateTable(DataAccess.GetInstance, "T070DpcPlnTrxHer_2", parms2, parms)
-                            Entity.DpcPlanTrxHeader.UpdateTable(DataAccess.GetInstance, "T070DpcPlnTrxHer_3", parms3, parms)
+                            UpdateTable(DataAccess.GetInstance, "T070DpcPlnTrxHer_2", parms2, parms)
+                            UpdateTable(DataAccess.GetInstance, "T070DpcPlnTrxHer_3", parms3, parms)
                             argSuccess = argSuccess + 1
                         Else
                             parms3.Add("daibiki_hikikae_amn", 0)
@@ -382,8 +382,8 @@ Partial Public Class DpcPlanTrxEntity
                             parms3.Add("warimashi_amn", 0)
                             parms3.Add("yuubinsyokei_amn", 0)
                             parms2.Add("shikii_jyuryo", 0)
-                            Entity.DpcPlanTrxHeader.UpdateTable(DataAccess.GetInstance, "T070DpcPlnTrxHer_2", parms2, parms)
-                            Entity.DpcPlanTrxHeader.UpdateTable(DataAccess.GetInstance, "T070DpcPlnTrxHer_3", parms3, parms)
+                            UpdateTable(DataAccess.GetInstance, "T070DpcPlnTrxHer_2", parms2, parms)
+                            UpdateTable(DataAccess.GetInstance, "T070DpcPlnTrxHer_3", parms3, parms)
                             argError = argError + 1
                         End If
 
@@ -399,8 +399,8 @@ Partial Public Class DpcPlanTrxEntity
                         parms3.Add("warimashi_amn", 0)
                         parms3.Add("yuubinsyokei_amn", 0)
                         parms2.Add("shikii_jyuryo", 0)
-                        Entity.DpcPlanTrxHeader.UpdateTable(DataAccess.GetInstance, "T070DpcPlnTrxHer_2", parms2, parms)
-                        Entity.DpcPlanTrxHeader.UpdateTable(DataAccess.GetInstance, "T070DpcPlnTrxHer_3", parms3, parms)
+                        UpdateTable(DataAccess.GetInstance, "T070DpcPlnTrxHer_2", parms2, parms)
+                        UpdateTable(DataAccess.GetInstance, "T070DpcPlnTrxHer_3", parms3, parms)
                         argError = argError + 1
                     End If
 

@@ -467,6 +467,13 @@ create table t070convrnpslclacgopdt (
   label_print_shohin_cd text, kamotsu_shohin_cd text, yuubin_bunrui_cd text, tyui_cd text
 );
 
+-- 運賃表 (UnchinCalculator): unchin_kbn '0' ゆうパック (class_cd = サイズ区分、kinrin_amn は差出と届け先が同じ都道府県、
+-- unchin_amn はそれ以外)、'1' 郵便 (class_cd = 郵便種別、定形外の規格外は種別 + 'K'、max_value = 重量 g かゆうパケットの
+-- 厚さ cm の上限)、'2' 加算・割引 (class_cd = 名前、額は unchin_amn)
+create table t070unchintariff (
+  unchin_kbn text, class_cd text, max_value numeric, kinrin_amn numeric, unchin_amn numeric
+);
+
 create table t021postalcodelist (
   pslnum text, lclpbcbdycod text, besprvmilboxdiv text
 );

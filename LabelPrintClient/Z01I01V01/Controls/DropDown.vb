@@ -43,7 +43,7 @@ Namespace Z01I01V01.Controls
         ''' <summary>コードマスタのコード区分名 (syscode1)</summary>
         Public Property KBN_NAME As String
 
-        ''' <summary>選択中の項目のコード (未選択は空文字)</summary>
+        ''' <summary>選択中の項目のコード (未選択は空文字。空文字を入れると空のコードの項目、なければ未選択)</summary>
         Public Property Value As Object Implements IControlEx.Value
             Get
                 If SelectedValue Is Nothing Then Return String.Empty
@@ -51,7 +51,7 @@ Namespace Z01I01V01.Controls
             End Get
             Set(value As Object)
                 Dim key As String = If(value Is Nothing OrElse IsDBNull(value), String.Empty, value.ToString())
-                If DataSource Is Nothing OrElse key.Length = 0 Then
+                If DataSource Is Nothing Then
                     SelectedIndex = -1
                     Return
                 End If

@@ -3,7 +3,7 @@ Imports jp.pelrora.LabelPrintClient.Z01I01V01.Controls
 Namespace Z01I01V01.Forms
 
     ''' <summary>
-    ''' 送り状種別を選んで印刷を始めるパネル (一覧画面の下部)
+    ''' 送り状種別を選んで印刷を始めるパネル (一覧画面の上部、機能ボタンの下)
     ''' </summary>
     Public Class OkurijyoPrintPanel
         Inherits Panel
@@ -21,14 +21,14 @@ Namespace Z01I01V01.Forms
             Controls.Add(cmdOkurijyo)
         End Sub
 
-        ''' <summary>送り状種別の一覧を設定する (選択中の種別は残す)</summary>
+        ''' <summary>送り状種別の一覧を設定する (選択中の種別は残す。選択がなければ空のコードの項目、それもなければ未選択)</summary>
         Public Sub SetOkurijyoList(ByVal data As DataTable, ByVal valueMember As String, ByVal displayMember As String)
             Dim current As Object = cmbOkurijyo.SelectedValue
             cmbOkurijyo.DataSource = Nothing
             cmbOkurijyo.ValueMember = valueMember
             cmbOkurijyo.DisplayMember = displayMember
             cmbOkurijyo.DataSource = data
-            If current IsNot Nothing Then cmbOkurijyo.SelectedValue = current
+            cmbOkurijyo.SelectedValue = If(current, String.Empty)
         End Sub
 
         Public Sub SetBtnPrintText(ByVal text As String)
@@ -37,7 +37,7 @@ Namespace Z01I01V01.Forms
     End Class
 
     ''' <summary>
-    ''' 一覧画面の基底クラス (タイトル、機能ボタン、送り状印刷パネル、折り畳み状態の保存)
+    ''' 一覧画面の基底クラス (上から順にタイトル、機能ボタン、送り状印刷パネル。画面の項目はその下 (y = 193 から) に置く。折り畳み状態の保存)
     ''' </summary>
     Public Class BaseForm
         Inherits BaseControl
@@ -69,9 +69,8 @@ Namespace Z01I01V01.Forms
             m_Title.Height = 28
             m_Title.TextAlign = ContentAlignment.MiddleLeft
             m_Title.Font = New Font(m_Title.Font.FontFamily, 12, FontStyle.Bold)
-            m_FunctionPanel.Dock = DockStyle.Bottom
-            m_FunctionPanel.AutoSize = True
-            OkurijyoPrint.Dock = DockStyle.Bottom
+            m_FunctionPanel.Dock = DockStyle.Top
+            OkurijyoPrint.Dock = DockStyle.Top
             Controls.Add(OkurijyoPrint)
             Controls.Add(m_FunctionPanel)
             Controls.Add(m_Title)
@@ -99,12 +98,13 @@ Namespace Z01I01V01.Forms
                 Dim method As String = FunctionMethods(i, 1)
                 If Me.GetType().GetMethod(method, Type.EmptyTypes) Is Nothing Then Continue For
                 Dim button As New FunctionButton With {.Name = "fnc" & method, .Text = caption.Replace("@1", vbCrLf), .Method = method,
-                                                       .Size = New Size(96, 40), .Tag = caption}
+                                                       .Size = New Size(96, 38), .Tag = caption}
                 AddHandler button.Click, Sub(sender, e) InvokeMethod(CType(sender, FunctionButton).Method)
                 m_Buttons(caption) = button
                 m_FunctionPanel.Controls.Add(button)
             Next
             m_FunctionPanel.MaximumSize = New Size(Math.Max(FncCount, 1) * 102, 0)
+            m_FunctionPanel.Height = CInt(Math.Ceiling(m_Buttons.Count / Math.Max(FncCount, 1))) * 44
         End Sub
 
         Private Sub InvokeMethod(ByVal method As String)

@@ -19,6 +19,16 @@ Namespace Z01I01V01.Forms
             m_List.DataSource = records
         End Sub
 
+        ''' <summary>
+        ''' 呼び出し元が T070WrkTblFwdDat にこの端末の processId で置いた管理番号の発送予定データ (置いた順)
+        ''' </summary>
+        Protected Shared Function ForwardedShipments(ByVal processId As String) As DataTable
+            Return Entity.Fill("SELECT h1.kanri_no, h1.print_no, h1.yubin_sbt, h1.haisoyoteidd_ymd, h1.todoke_kokyaku1_nm, h1.todoke_kokyaku_adr1, h1.tsuiseki_no" &
+                               " FROM T070DpcPlnTrxHer_1 h1 INNER JOIN T070WrkTblFwdDat w ON w.value01 = h1.kanri_no WHERE w.machine_id = :machine" &
+                               " AND w.process_id = :process AND h1.com_member_id = :member ORDER BY w.sort_seq",
+                               "machine", Configuration.SystemContext.MachineId, "process", processId, "member", Configuration.SystemContext.ComMemberID)
+        End Function
+
         ''' <summary>表示しているデータ</summary>
         Public ReadOnly Property Records As DataTable
             Get

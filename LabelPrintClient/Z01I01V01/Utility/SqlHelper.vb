@@ -62,6 +62,11 @@ Namespace Z01I01V01.Utility
             Return GetNowDate().AddDays(-1).ToString("yyyyMMdd")
         End Function
 
+        ''' <summary>値が from～to (両端を含む) にある条件 (" BETWEEN from AND to")</summary>
+        Public Shared Function ConvertSqlBetween(ByVal fromExpression As String, ByVal toExpression As String) As String
+            Return " BETWEEN " & fromExpression & " AND " & toExpression & " "
+        End Function
+
         ''' <summary>データベースの現在日時</summary>
         Public Shared Function GetNowDateTime() As Date
             Using query As PreparedQuery = DataAccess.GetInstance().CreatePreparedQuery("SELECT " & ConvertSqlDate())

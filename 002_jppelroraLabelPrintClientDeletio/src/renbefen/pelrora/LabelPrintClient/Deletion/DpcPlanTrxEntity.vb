@@ -1,10 +1,10 @@
 Imports jp.pelrora.LabelPrintClient.Deletion
-Imports renbefen.pelrora.LabelPrintClient.Z01I01V01.Entity
-Imports renbefen.pelrora.LabelPrintClient.Z01I01V01.Utility
+Imports jp.pelrora.LabelPrintClient.Z01I01V01.Entity
+Imports jp.pelrora.LabelPrintClient.Z01I01V01.Utility
 Imports Byd.Connection
-Imports renbefen.pelrora.LabelPrintClient.Z01I01V01.Configuration
+Imports jp.pelrora.LabelPrintClient.Z01I01V01.Configuration
 
-Namespace Global.renbefen.pelrora.LabelPrintClient.Deletion
+Namespace Global.jp.pelrora.LabelPrintClient.Deletion
 ''' <summary>
 ''' データ更新用クラス
 ''' </summary>
