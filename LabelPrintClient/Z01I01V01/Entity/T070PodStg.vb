@@ -5,9 +5,10 @@ Namespace Z01I01V01.Entity
     ''' <summary>代引・郵便振替設定</summary>
     Public Class T070PodStg
 
-        ''' <summary>ログイン中の会員・PC の設定</summary>
+        ''' <summary>会員・PC のユーザーごとの代引設定 (削除されていないもの)</summary>
         Public Shared Function GetPodStgList() As DataTable
-            Return Fill("SELECT * FROM T070PodStg WHERE com_member_id = :member AND com_pc_id = :pc", "member", SystemContext.ComMemberID, "pc", SystemContext.ComPcID)
+            Return Fill("SELECT * FROM T070PodStg WHERE com_member_id = :member AND com_pc_id = :pc AND del_kbn = '0' ORDER BY login_user_id",
+                        "member", SystemContext.ComMemberID, "pc", SystemContext.ComPcID)
         End Function
 
     End Class
