@@ -94,7 +94,7 @@ Public Class Part002ListTests
             form.txtYMD_TO.Text = ""
             form.btnSearch.PerformClick()
             Assert.Empty(Shown(form))
-            Assert.Contains(driver.Messages, Function(m) m.StartsWith("情報"))
+            Assert.Contains("該当するデータがありません。", driver.Messages)
         End Using
     End Sub
 
@@ -224,7 +224,7 @@ Public Class Part002ListTests
             form.txtTODOKE_GROUP_CD.Text = "NONE"
             Assert.False(CBool(FormDriver.Invoke(form, "CheckItem", form.txtTODOKE_GROUP_CD)))
             Assert.Equal("", form.lblTODOKE_GROUP_NM.Text)
-            Assert.Contains(driver.Messages, Function(m) m.StartsWith("エラー"))
+            Assert.Contains("お届け先グループコードが存在しません。", driver.Messages)
         End Using
     End Sub
 
