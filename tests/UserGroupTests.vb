@@ -326,4 +326,23 @@ Public Class UserGroupTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub MemberServerRefusalIsShownAfterTheSave()
+        Using driver As New FormDriver, form = FormDriver.Open(New UserGroupForm())
+            Dim url = SystemContext.SysInfo.CenterUrl
+            SystemContext.MemberDic.env_kbn = "0"
+            SystemContext.SysInfo.CenterUrl = "http://127.0.0.1:9/"
+            Try
+                form.cmbLoginUserNM.SelectedValue = "1"
+                form.btnLogin.PerformClick()
+            Finally
+                SystemContext.MemberDic.env_kbn = "1"
+                SystemContext.SysInfo.CenterUrl = url
+            End Try
+            Assert.Equal(2, driver.Messages.Count)
+            Assert.Contains("9", driver.Messages(0))
+            Assert.Equal("ユーザー管理マスタの処理が完了しました。", driver.Messages(1))
+        End Using
+    End Sub
+
 End Class
