@@ -69,22 +69,24 @@ Public Class UserGroupTests
     <Fact>
     Public Sub NewUserIsSavedWithItsDictionariesAndTemplates()
         Using driver As New FormDriver, form = FormDriver.Open(New UserGroupForm())
+            Dim nextId = (CLng(Context.Sql("select numbering_no from T070Numbering where com_pc_id = '01' and numbering_kbn = '004'")) + 1).ToString()
             SystemContext.MemberDic.env_kbn = "0"
             Try
-                Click(form, "btnInsert_Click_1")
-                form.txtLoginUserNM.Text = "新規ユーザー"
+                form.btnInsert.PerformClick()
                 form.ForMotCodeCombo.SelectedValue = "000001"
-                Click(form, "btnLogin_Click_1")
+                form.btnLogin.PerformClick()
+                form.txtLoginUserNM.Text = "O'新規"
+                form.btnLogin.PerformClick()
             Finally
                 SystemContext.MemberDic.env_kbn = "1"
             End Try
-            Dim id = Context.Sql("select login_user_id from T070UsrLinMst where login_user_name = '新規ユーザー' and del_kbn = '0'")
-            Assert.NotNull(id)
-            Assert.Equal("' '", "'" & Context.Sql("select login_group_id from T070UsrLinMst where login_user_id = :id", "id", id).ToString() & "'")
-            Assert.Equal(1L, CLng(Context.Sql("select count(*) from T070MemberLinDic where login_user_id = :id and far_mot_cd = '000001'", "id", id)))
-            Assert.Equal(1L, CLng(Context.Sql("select count(*) from T070PodStg where login_user_id = :id", "id", id)))
-            Assert.True(CLng(Context.Sql("select count(*) from T070PrtLblCnfMst where login_user_id = :id", "id", id)) > 0)
-            Assert.Equal("1", Context.Sql("select center_send_flg from T070MemberLinDic where login_user_id = :id", "id", id))
+            Assert.Equal("ログインユーザー名を入力してください。", driver.Messages(0))
+            Assert.Equal(nextId, Context.Sql("select login_user_id from T070UsrLinMst where login_user_name = 'O''新規' and del_kbn = '0'"))
+            Assert.Equal(" ", Context.Sql("select login_group_id from T070UsrLinMst where login_user_id = :id", "id", nextId))
+            Assert.Equal(1L, CLng(Context.Sql("select count(*) from T070MemberLinDic where login_user_id = :id and far_mot_cd = '000001'", "id", nextId)))
+            Assert.Equal(1L, CLng(Context.Sql("select count(*) from T070PodStg where login_user_id = :id", "id", nextId)))
+            Assert.True(CLng(Context.Sql("select count(*) from T070PrtLblCnfMst where login_user_id = :id", "id", nextId)) > 0)
+            Assert.Equal("1", Context.Sql("select center_send_flg from T070MemberLinDic where login_user_id = :id", "id", nextId))
         End Using
     End Sub
 
@@ -253,6 +255,25 @@ Public Class UserGroupTests
             Assert.Equal(id, GroupOf("84"))
             Assert.Equal("1", Context.Sql("select use_kbn from T070GrpMstStg where login_group_id = :id and master_type = '1'", "id", id))
             Assert.Equal("0", Context.Sql("select password_xst from T070GrpLinMst where login_group_id = :id", "id", id))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SavingAGroupRenamesItAndMovesARemovedMemberOut()
+        Using driver As New FormDriver
+            AddGroup("25", "編集するグループ")
+            AddUser("86", "外すユーザー", "25")
+            Using form = FormDriver.Open(New UserGroupForm())
+                ShowTab(form, form.TabGroup)
+                form.cmbGroupNM.SelectedValue = "25"
+                form.txtGroupNM.Text = "編集したグループ"
+                Dim row = Enumerable.Range(1, form.flexUser.Rows.Count - 1).First(Function(r) form.flexUser(r, "login_user_id").ToString() = "86")
+                form.flexUser(row, "削除") = True
+                form.btnUserDelete.PerformClick()
+                form.btnLogin.PerformClick()
+            End Using
+            Assert.Equal("編集したグループ", Context.Sql("select login_group_nm from T070GrpLinMst where login_group_id = '25'"))
+            Assert.Equal(" ", GroupOf("86"))
         End Using
     End Sub
 

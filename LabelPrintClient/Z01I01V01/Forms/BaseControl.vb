@@ -101,13 +101,15 @@ Namespace Z01I01V01.Forms
             End Try
         End Function
 
+        ''' <summary>必須項目の名前 (関連付けたラベル、ガイド、または左隣のラベルの表示)</summary>
         Private Shared Function RequiredName(ByVal c As Control) As String
-            Dim link As Control = Nothing
             Dim text As EditText = TryCast(c, EditText)
-            If text IsNot Nothing Then link = text.LinkLabelControl
-            If link IsNot Nothing Then Return link.Text
+            If text IsNot Nothing AndAlso text.LinkLabelControl IsNot Nothing Then Return text.LinkLabelControl.Text
             Dim guide As String = CType(c, IControlEx).GuideText
-            Return If(String.IsNullOrEmpty(guide), c.Name, guide)
+            If Not String.IsNullOrEmpty(guide) Then Return guide
+            Dim label As Label = c.Parent.Controls.OfType(Of Label)().Where(Function(l) l.Right <= c.Left AndAlso l.Bottom > c.Top AndAlso l.Top < c.Bottom) _
+                                 .OrderByDescending(Function(l) l.Right).FirstOrDefault()
+            Return If(label Is Nothing, c.Name, label.Text.TrimEnd("："c, ":"c, " "c))
         End Function
 
         ''' <summary>登録したすべてのコントロールの値をグループごとに初期化する</summary>
