@@ -169,11 +169,11 @@ Partial Public Class COM_FILE_CONVERT
                     Dim kanriNo As String = Utility.Core.ReplaceNullValueAsString(dr("kanri_no"), String.Empty).Trim
                     keydt.Add("kanri_no", kanriNo)
                 Else
-                    ' Master rows are keyed on every keyTable column except the status and
-                    ' numbering columns, which are not table columns.
+                    ' Master rows are keyed on every keyTable column except the status (has_*)
+                    ' and numbering columns, which are not table columns.
                     For Each col As DataColumn In keyTable.Columns
                         Dim colnm As String = col.ColumnName
-                        If Not colnm.Equals("has_error") AndAlso Not colnm.Equals("has_warning") _
+                        If Not colnm.StartsWith("has_") _
                             AndAlso Not colnm.Equals("tmp_syuyaku_no") AndAlso Not colnm.Equals("record_no") _
                             AndAlso Not colnm.Equals("renban") Then
                             keydt.Add(colnm, dr.Item(colnm))

@@ -241,7 +241,9 @@ Partial Public Class COM_FILE_CONVERT
             'マスタデータテーブルの有無チェック
             If _entityService.IsExistsTableData(Me.m_DataAccess, "T070PdtMst", masterKeys) = True Then
                 '更新
-                columnValues.Add("toroku_ymd", DateTime.Now)
+                columnValues.Add("koshin_login_group_id", SystemContext.LoginGroupID)
+                columnValues.Add("koshin_login_user_id", SystemContext.LoginUserID)
+                columnValues.Add("koshin_ymd", DateTime.Now)
                 _entityService.UpdateTable(Me.m_DataAccess, "T070PdtMst", columnValues, masterKeys)
             Else
                 '追加
@@ -250,9 +252,7 @@ Partial Public Class COM_FILE_CONVERT
                 columnValues.Add("login_group_id", IIf(SystemContext.CommonPdt = 0, " ", SystemContext.LoginGroupID))
                 columnValues.Add("login_user_id", SystemContext.LoginUserID)
                 columnValues.Add("shohin_cd", shohin_cd)
-                columnValues.Add("koshin_login_group_id", SystemContext.LoginGroupID)
-                columnValues.Add("koshin_login_user_id", SystemContext.LoginUserID)
-                columnValues.Add("koshin_ymd", DateTime.Now)
+                columnValues.Add("toroku_ymd", DateTime.Now)
                 _entityService.InsertTable(Me.m_DataAccess, "T070PdtMst", columnValues)
             End If
         ElseIf hinmeiUpdateKubun = MasterReferenceType.Insert Then

@@ -513,7 +513,7 @@ Partial Public Class COM_FILE_CONVERT
                     Dim ymd = DateTime.Now.ToString("yyyyMMdd")
                     If nRows.Count > 0 Then
                         For Each nRow As DataRow In nRows
-                            If nRow.GetValue(Of String)("uketsuke_ymd").IsNullOrWhiteSpace() Then
+                            If nRow.GetValue(Of String)("INPUT_VALUE").IsNullOrWhiteSpace() Then
                                 nRow("INPUT_VALUE") = ymd
                             End If
                         Next

@@ -670,10 +670,10 @@ Partial Public Class COM_FILE_CONVERT
         ' form, which raises FormClosed, and that is the only place SubClosed gets the chance to
         ' show the summary.
         AddHandler m_Form_Status.FormClosed, AddressOf SubClosed
-        ' Header and body rows left in the import list tables from a previous run are deleted
-        ' before this run adds its own.
-        _entityService.Del_T070ImpListHeader(m_DataAccess)
+        ' The login user's header and body rows left in the import list tables from a previous
+        ' run are deleted (body first, found through the header) before this run adds its own.
         _entityService.Del_T070ImpListBody(m_DataAccess)
+        _entityService.Del_T070ImpListHeader(m_DataAccess)
         ' The whole import runs inside the constructor and finishes before the constructor
         ' returns.
         ProcessStart()
@@ -714,7 +714,8 @@ Partial Public Class COM_FILE_CONVERT
     ''' waiting form, whatever the outcome.
     ''' </summary>
     Public Sub ProcessStart()
-        ' The library default encoding is switched to Unicode for the duration of the import.
+        ' The library default encoding is switched to Unicode for the duration of the import, and
+        ' back in the Finally, also after a failure.
         LpcString.DefaultEncoding = Encoding.Unicode
         Try
             LocalConnectionUtility.SetLocalDataAccessProperty()
@@ -733,6 +734,7 @@ Partial Public Class COM_FILE_CONVERT
             MessageBox.Show(MessageManger.GetMessage("E0742019013", New String() {}), "エラー", MessageBoxButtons.OK, MessageBoxIcon.Hand)
             Return
         Finally
+            LpcString.DefaultEncoding = Encoding.Default
             CloseListAccessor()
             ' The accessor is Nothing here when GetLocalDataAccess failed before it was assigned.
             If NumberingAccessor IsNot Nothing Then
@@ -749,9 +751,6 @@ Partial Public Class COM_FILE_CONVERT
             CloseAction("")
             GC.Collect()
         End Try
-        ' This line is reached only on the normal path, because the Catch returns first and leaves
-        ' the default encoding set to Unicode.
-        LpcString.DefaultEncoding = Encoding.Default
     End Sub
 
     ''' <summary>

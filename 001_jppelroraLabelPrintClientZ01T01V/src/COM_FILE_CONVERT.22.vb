@@ -87,7 +87,7 @@ Partial Public Class COM_FILE_CONVERT
                     Dim param As New Dictionary(Of String, Object)
                     param.Add("com_member_id", SystemContext.ComMemberID)
                     param.Add("com_pc_id", SystemContext.ComPcID)
-                    param.Add("login_group_id", SystemContext.LoginGroupID)
+                    param.Add("login_group_id", IIf(SystemContext.CommonCust = 0, " ", SystemContext.LoginGroupID))
                     param.Add("login_user_id", SystemContext.LoginUserID)
                     param.Add("kokyaku_key_cd", pk_kokyaku_key_cd)
                     PkExist = _entityService.IsExistsTableData(m_DataAccess, "T070CliMst", param)

@@ -325,9 +325,10 @@ Partial Public Class COM_FILE_CONVERT
                             m_argKaigyo = Core.ReplaceNullValueAsString(BtblData("KAIGYO_KBN"), String.Empty)
 
                             If Core.ReplaceNullValueAsString(BtblData("DATA_FORM"), String.Empty) = "1" Then
-                                ' The body read here is not added to originalDataString. Only
-                                ' the skipped header lines are.
+                                ' The body lines follow the skipped header lines in
+                                ' originalDataString, one per parsed record.
                                 Dim buff As String = stream.ReadToEnd
+                                originalDataString.AddRange(buff.Trim(vbCr, vbLf).Split(New String() {vbCrLf, vbLf}, StringSplitOptions.None))
                                 DataArrayList = CsvToArrayList1(buff, m_argKugiri, _bracketType)
                             Else
 
@@ -617,9 +618,9 @@ Partial Public Class COM_FILE_CONVERT
                             '「カラムヘッダーの有り」を選択した場合は指定された行数分のデータを読み飛ばす
                             If Not m_argHeader_Umu = "0" Then
                                 For iloop As Integer = 0 To m_argColheader_Line_Cnt - 1
-                                    ' Header lines in fixed-length files are discarded and are
-                                    ' not kept in originalDataString.
-                                    buff = Core.strVistaMojiOkikaeru(stream.ReadLine)
+                                    ' Header lines are kept in originalDataString as read, for the
+                                    ' unmatched-item text output.
+                                    originalDataString.Add(stream.ReadLine)
                                 Next
                             End If
 

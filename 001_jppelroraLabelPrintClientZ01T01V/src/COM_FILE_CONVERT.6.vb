@@ -544,17 +544,17 @@ Partial Public Class COM_FILE_CONVERT
 
                 ' OutputFile and Disposal rows end here, returning True with no error record.
                 ' OutputFile rows also keep their file line under the item key; for example, 1
-                ' header line plus LoopCount 4 gives 5. Other kinds go on through the checks.
+                ' header line plus line index cnt_i 4 gives 5. Other kinds go on through the checks.
                 importKind = RemoveNoImportData(m_argFilter, ItemDataTable_checktable, dt, item)
 
                 If importKind = ImportType.OutputFile Then
 
                     If exceptionItems.ContainsKey(item) Then
                         Dim list As List(Of Integer) = exceptionItems(item)
-                        list.Add(m_argColheader_Line_Cnt + LoopCount)
+                        list.Add(m_argColheader_Line_Cnt + cnt_i)
                     Else
                         Dim list As New List(Of Integer)()
-                        list.Add(m_argColheader_Line_Cnt + LoopCount)
+                        list.Add(m_argColheader_Line_Cnt + cnt_i)
                         exceptionItems.Add(item, list)
                     End If
                     Return True

@@ -1084,10 +1084,12 @@ Partial Public Class FileOutEntity
     ''' <param name="value">値</param>
     ''' <remarks></remarks>
     Private Shared Sub setQueryParameter(ByRef statement As PreparedQuery, ByVal key As String, ByVal value As Object)
-        ' Only exact boxed types are accepted. Short, Byte, Boolean, DBNull and Nothing all
-        ' fall to the ArgumentException, so callers must box such values as one of the listed
-        ' types.
-        If TypeOf (value) Is Integer Then
+        ' Only exact boxed types and null are accepted. Short, Byte and Boolean fall to the
+        ' ArgumentException, so callers must box such values as one of the listed types. A
+        ' DBNull or Nothing (an empty number or date in the duplicate check) binds as NULL.
+        If value Is Nothing OrElse IsDBNull(value) Then
+            statement.SetString(key, Nothing)
+        ElseIf TypeOf (value) Is Integer Then
             statement.SetInt(key, CInt(value))
         ElseIf TypeOf (value) Is Long Then
             statement.SetLong(key, CLng(value))
@@ -1634,11 +1636,12 @@ Partial Public Class FileOutEntity
     ''' <remarks></remarks>
     Public Sub Del_T070ImpListHeader(ByVal accessor As DataAccess)
         Dim sbSQL As StringBuilder = New StringBuilder
-        ' Deletes the header rows of every processing number, not just one. The body table is
-        ' cleared separately by Del_T070ImpListBody.
-        sbSQL.Append("DELETE FROM T070ImpListHeader")
+        ' Deletes the login user's header rows of every processing number. The body table is
+        ' cleared separately by Del_T070ImpListBody, which must run first.
+        sbSQL.Append("DELETE FROM T070ImpListHeader" & UserKeys)
         Using query As PreparedQuery = accessor.CreatePreparedQuery(sbSQL.ToString)
             Try
+                SetUserKeys(query)
                 query.ExecuteNoQuery()
             Catch ex As Exception
                 Throw ex
@@ -1654,11 +1657,12 @@ Partial Public Class FileOutEntity
     ''' <remarks></remarks>
     Public Sub Del_T070ImpListBody(ByVal accessor As DataAccess)
         Dim sbSQL As StringBuilder = New StringBuilder
-        ' Deletes the body rows of every processing number. Clearing only one of the two
-        ' tables leaves rows the error list cannot join.
-        sbSQL.Append("DELETE FROM T070ImpListBody")
+        ' Deletes the body rows of the login user's processing numbers. Clearing only one of the
+        ' two tables leaves rows the error list cannot join.
+        sbSQL.Append("DELETE FROM T070ImpListBody WHERE syori_no IN (SELECT syori_no FROM T070ImpListHeader" & UserKeys & ")")
         Using query As PreparedQuery = accessor.CreatePreparedQuery(sbSQL.ToString)
             Try
+                SetUserKeys(query)
                 query.ExecuteNoQuery()
             Catch ex As Exception
                 Throw ex
@@ -1666,6 +1670,15 @@ Partial Public Class FileOutEntity
                 query.Close()
             End Try
         End Using
+    End Sub
+
+    Private Const UserKeys As String = " WHERE com_member_id = :member AND com_pc_id = :pc AND login_group_id = :grp AND login_user_id = :usr"
+
+    Private Shared Sub SetUserKeys(ByVal query As PreparedQuery)
+        query.SetString("member", SystemContext.ComMemberID)
+        query.SetString("pc", SystemContext.ComPcID)
+        query.SetString("grp", SystemContext.LoginGroupID)
+        query.SetString("usr", SystemContext.LoginUserID)
     End Sub
 #End Region
 

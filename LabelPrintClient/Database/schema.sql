@@ -368,7 +368,7 @@ create table t070sepdefldgshtmstbdw (
 
 create table t070climst (
   com_member_id text, com_pc_id text, login_group_id text, login_user_id text, kokyaku_key_cd text,
-  kokyaku_long_seq numeric, kokyaku_otodoke_sbt text, kokyaku_goirai_sbt text, kokyaku_syuka_sbt text,
+  kokyaku_long_seq text, kokyaku_otodoke_sbt text, kokyaku_goirai_sbt text, kokyaku_syuka_sbt text,
   kokyaku_zip text, kokyaku_adr1 text, kokyaku_adr2 text, kokyaku_adr3 text, kokyaku1_nm text, kokyaku2_nm text,
   kokyakukana1_kn text, kokyakukana2_kn text, keisho_kbn text, kokyaku_tel text, mail1_adr text, mail1_sbt text,
   mail2_adr text, mail2_sbt text, kyokudome_kbn text, haitatsumail_kbn text, saihaitatsumail_kbn text,

@@ -209,37 +209,47 @@ insert into t030cmnspaycstmermst values ('12345678', '00000001', '00001', '00001
 -- part 001
 -- import filters (io_kbn 1) of member 0000000001 / PC 01, one per data pattern 1-6 as delimited text and one
 -- fixed-length; layout rows: item_pos = column (text) or 1-based byte position (fixed, with item_len); field_type
--- 1 text, 2 number, 3 date; check_s -1 = not read from the file
+-- 1 text (dates kept as text yyyyMMdd), 2 number, 3 date; item_fix = fixed value of a row not read from the file
 insert into t070mststginpoupher (com_member_id, com_pc_id, data_nm, io_kbn, data_type, data_ptn, file_path, format_sbt,
   data_form, header_umu, colheader_line_cnt, rec_len, kugiri_kbn, custom_separator, kakomi_kbn, kaigyo_kbn, charset,
   todokesaki_upd_kbn, goirainushi_upd_kbn, syukasaki_upd_kbn, shohin_upd_kbn, yuubin_sbt_trs_kbn, weight_unit,
   torikomi_cnd_kbn, output_meisai, number_boxed_kbn) values
-  ('0000000001', '01', '発送予定CSV', '1', '1', '1', '', '0', '1', '1', 1, null, '1', null, '1', '1', '1', '0', '0', '0', '0', '0', '2', '0', '0', '0'),
-  ('0000000001', '01', '発送履歴TSV', '1', '1', '2', '', '0', '1', '1', 1, null, '2', null, '0', '1', '3', '0', '0', '0', '0', '0', '2', '0', '0', '0'),
-  ('0000000001', '01', '顧客CSV', '1', '1', '3', '', '0', '1', '1', 1, null, '1', null, '1', '1', '3', '0', '0', '0', '0', '0', '2', '0', '0', '0'),
-  ('0000000001', '01', '商品CSV', '1', '1', '4', '', '0', '1', '1', 1, null, '3', null, '2', '1', '1', '0', '0', '0', '0', '0', '2', '0', '0', '0'),
-  ('0000000001', '01', '記事CSV', '1', '1', '5', '', '0', '1', '0', 0, null, '4', '|', '0', '1', '3', '0', '0', '0', '0', '0', '2', '0', '0', '0'),
-  ('0000000001', '01', '届け先グループCSV', '1', '1', '6', '', '0', '1', '1', 1, null, '1', null, '1', '1', '3', '0', '0', '0', '0', '0', '2', '0', '0', '0'),
-  ('0000000001', '01', '商品固定長', '1', '1', '4', '', '0', '3', '0', 0, 40, null, null, '0', '1', '1', '0', '0', '0', '0', '0', '2', '0', '0', '0');
+  ('0000000001', '01', '発送予定CSV', '1', '1', '1', '', '0', '1', '1', 1, null, '1', null, '1', '1', '1', '4', '4', '4', '4', '2', '2', '0', '0', '0'),
+  ('0000000001', '01', '発送履歴TSV', '1', '1', '2', '', '0', '1', '1', 1, null, '2', null, '0', '1', '3', '4', '4', '4', '4', '2', '2', '0', '0', '0'),
+  ('0000000001', '01', '顧客CSV', '1', '1', '3', '', '0', '1', '1', 1, null, '1', null, '1', '1', '3', '4', '4', '4', '4', '2', '2', '0', '0', '0'),
+  ('0000000001', '01', '商品CSV', '1', '1', '4', '', '0', '1', '1', 1, null, '3', null, '2', '1', '1', '4', '4', '4', '4', '2', '2', '0', '0', '0'),
+  ('0000000001', '01', '記事CSV', '1', '1', '5', '', '0', '1', '0', 0, null, '4', '|', '0', '1', '3', '4', '4', '4', '4', '2', '2', '0', '0', '0'),
+  ('0000000001', '01', '届け先グループCSV', '1', '1', '6', '', '0', '1', '1', 1, null, '1', null, '1', '1', '3', '4', '4', '4', '4', '2', '2', '0', '0', '0'),
+  ('0000000001', '01', '商品固定長', '1', '1', '4', '', '0', '3', '0', 0, 40, null, null, '0', '1', '1', '4', '4', '4', '4', '2', '2', '0', '0', '0');
 insert into t070mststginpoupbdw (com_member_id, com_pc_id, data_nm, io_kbn, data_type, data_ptn, renban, order_no,
   field_nm, field_janm, table_nm, item_pos, item_len, field_type, field_size_sys, field_size_deci, check_not_null,
-  check_repeat, trim_kbn, def_value, check_s)
-select '0000000001', '01', f, '1', '1', p, r, r, n, j, t, pos, len, ty, sz, 0, nn, rp, '1', d, case when pos is null then '-1' end
+  check_repeat, trim_kbn, item_fix, check_s)
+select '0000000001', '01', f, '1', '1', p, r, r, n, j, t, pos, len, ty, sz, 0, nn, rp, case when len is null then '1' else '9' end, d, case when pos is null then '-1' end
 from (values
   ('発送予定CSV', '1', 1, 'okyakusama_kanri_no', 'お客様管理番号', '出荷予定トラン', 1, null, '1', 20, '1', '0', null),
-  ('発送予定CSV', '1', 2, 'haisoyoteidd_ymd', '発送予定日', '出荷予定トラン', 2, null, '3', 8, '0', '0', null),
+  ('発送予定CSV', '1', 2, 'haisoyoteidd_ymd', '発送予定日', '出荷予定トラン', 2, null, '1', 10, '0', '0', null),
   ('発送予定CSV', '1', 3, 'todoke_kokyaku_zip', 'お届け先郵便番号', '出荷予定トラン', 3, null, '1', 8, '1', '0', null),
   ('発送予定CSV', '1', 4, 'todoke_kokyaku_adr1', 'お届け先住所1', '出荷予定トラン', 4, null, '1', 40, '1', '0', null),
   ('発送予定CSV', '1', 5, 'todoke_kokyaku1_nm', 'お届け先名1', '出荷予定トラン', 5, null, '1', 40, '1', '0', null),
   ('発送予定CSV', '1', 6, 'todoke_kokyaku_tel', 'お届け先電話番号', '出荷予定トラン', 6, null, '1', 13, '0', '0', null),
   ('発送予定CSV', '1', 7, 'shohin_nm', '品名', '出荷予定トラン', 7, null, '1', 50, '0', '0', null),
   ('発送予定CSV', '1', 8, 'shohin_suryo', '数量', '出荷予定トラン', 8, null, '2', 5, '0', '0', null),
+  ('発送予定CSV', '1', 9, 'yubin_sbt', '郵便物種別', '出荷予定トラン', 9, null, '1', 1, '0', '0', null),
+  ('発送予定CSV', '1', 10, 'shohin_cd', '商品コード', '出荷予定トラン', 10, null, '1', 20, '0', '0', null),
+  ('発送予定CSV', '1', 11, 'shohin_jyuryo', '重量', '出荷予定トラン', 11, null, '2', 6, '0', '0', null),
+  ('発送予定CSV', '1', 12, 'shohin_tanka', '単価', '出荷予定トラン', 12, null, '2', 8, '0', '0', null),
+  ('発送予定CSV', '1', 13, 'input_kbn', '入力区分', '出荷予定トラン', null, null, '1', 1, '0', '0', null),
+  ('発送予定CSV', '1', 14, 'syukka_kigen_ymd', '出荷期限日', '出荷予定トラン', null, null, '1', 10, '0', '0', null),
+  ('発送予定CSV', '1', 15, 'tochaku_kigen_ymd', '到着期限日', '出荷予定トラン', null, null, '1', 10, '0', '0', null),
   ('発送履歴TSV', '2', 1, 'okyakusama_kanri_no', 'お客様管理番号', '出荷予定トラン', 1, null, '1', 20, '1', '0', null),
-  ('発送履歴TSV', '2', 2, 'haisoyoteidd_ymd', '発送予定日', '出荷予定トラン', 2, null, '3', 8, '0', '0', null),
+  ('発送履歴TSV', '2', 2, 'haisoyoteidd_ymd', '発送予定日', '出荷予定トラン', 2, null, '1', 10, '0', '0', null),
   ('発送履歴TSV', '2', 3, 'todoke_kokyaku_zip', 'お届け先郵便番号', '出荷予定トラン', 3, null, '1', 8, '1', '0', null),
   ('発送履歴TSV', '2', 4, 'todoke_kokyaku_adr1', 'お届け先住所1', '出荷予定トラン', 4, null, '1', 40, '1', '0', null),
   ('発送履歴TSV', '2', 5, 'todoke_kokyaku1_nm', 'お届け先名1', '出荷予定トラン', 5, null, '1', 40, '1', '0', null),
   ('発送履歴TSV', '2', 6, 'todoke_kokyaku_tel', 'お届け先電話番号', '出荷予定トラン', 6, null, '1', 13, '0', '0', null),
+  ('発送履歴TSV', '2', 7, 'shohin_jyuryo_amn', '重量', '出荷予定トラン', 7, null, '2', 6, '0', '0', null),
+  ('発送履歴TSV', '2', 8, 'yubin_sbt', '郵便物種別', '出荷予定トラン', null, null, '1', 1, '0', '0', '1'),
+  ('発送履歴TSV', '2', 9, 'input_kbn', '入力区分', '出荷予定トラン', null, null, '1', 1, '0', '0', null),
   ('顧客CSV', '3', 1, 'kokyaku_key_cd', '顧客コード', 'T070CliMst', 1, null, '1', 20, '1', '1', null),
   ('顧客CSV', '3', 2, 'kokyaku1_nm', '顧客名1', 'T070CliMst', 2, null, '1', 40, '1', '0', null),
   ('顧客CSV', '3', 3, 'kokyaku_zip', '郵便番号', 'T070CliMst', 3, null, '1', 8, '1', '0', null),
@@ -259,11 +269,30 @@ from (values
   ('商品固定長', '4', 2, 'shohin_nm', '商品名', 'T070PdtMst', 11, 20, '1', 20, '1', '0', null),
   ('商品固定長', '4', 3, 'shohin_tanka', '単価', 'T070PdtMst', 31, 10, '2', 8, '0', '0', null)
 ) v(f, p, r, n, j, t, pos, len, ty, sz, nn, rp, d);
--- code conversion and import conditions used by the shipment filter
+-- code conversion (exchange_code_sbt 1 = yubin_sbt) and import conditions used by the shipment filter
 insert into t070mstconvrncod values
-  ('0000000001', '01', '発送予定CSV', 'yubin_sbt', 'P', '0');
+  ('0000000001', '01', '発送予定CSV', '1', 'P', '0');
 insert into t070mstcndcaptur values
   ('0000000001', '01', '発送予定CSV', 1, 1, 999999, 99999, '0', '');
 -- settings the import reads: 56 = amount limits (entry 5: the cash-on-delivery summary limit in constant01)
 insert into t070sigstgmst (sys_code_id, code_no, code_nm, constant01) values
   ('56', '5', '代引まとめ上限金額', '300000');
+-- the far code's products under the cargo codes the import looks up (kamotsu_shohin_cd of ゆうパック and its COD,
+-- and of postal mail without COD)
+insert into t070convrnpslclacgopdt values
+  ('1', '0', '0', '0', '0', '0', '0', '0', '0', '0', '00202', '202', '', '');
+insert into t070memberfarpdtdic values
+  ('0000000001', '01', '000001', '202', 20000101, 99991231, '00000000', '00000000', '00000000', '00000000', '0', '1',
+   now(), now(), '1', '1');
+insert into t070memberfarpdtdic
+  select com_member_id, com_pc_id, far_mot_cd, substr(kamotsu_sho_cd, 3), apl_stt_ymd, apl_tmt_ymd, ent_cod, bes_cod,
+    dep001_cod, dep002_cod, lblprtmemberpytmtdcod, shinnsei098, toroku_ymd, koshin_ymd, koshin_login_group_id,
+    koshin_login_user_id
+  from t070memberfarpdtdic where kamotsu_sho_cd in ('00101', '00103');
+-- postal codes of the address dictionary (stubs/SHRJIS/SHRJIS.txt) with their local body codes and sorting numbers
+insert into t021postalcodelist
+  select z, j, '0' from (values ('0600000', '01101'), ('0600001', '01101'), ('9800000', '04101'), ('1000000', '13101'),
+    ('1000001', '13101'), ('1000005', '13101'), ('1040061', '13102'), ('1050000', '13103'), ('1600000', '13104'),
+    ('2310000', '14104'), ('4600000', '23106'), ('6040000', '26104'), ('5300000', '27127'), ('8120000', '40132'),
+    ('9000000', '47201')) v(z, j);
+insert into t021sortno select pslnum, '1', substr(pslnum, 1, 3), '0', '00001' from t021postalcodelist;

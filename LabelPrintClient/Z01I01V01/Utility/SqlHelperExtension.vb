@@ -7,10 +7,10 @@ Namespace Z01I01V01.Utility
     ''' </summary>
     Public Module SqlHelperExtension
 
-        ''' <summary>列の値 (行が無い・DBNull のときは既定値)</summary>
+        ''' <summary>列の値 (行・列が無い、DBNull のときは既定値)</summary>
         <Extension()>
         Public Function GetValue(Of T)(ByVal row As DataRow, ByVal columnName As String) As T
-            If row Is Nothing OrElse IsDBNull(row(columnName)) Then Return Nothing
+            If row Is Nothing OrElse Not row.Table.Columns.Contains(columnName) OrElse IsDBNull(row(columnName)) Then Return Nothing
             Return CType(row(columnName), T)
         End Function
 
