@@ -1,5 +1,7 @@
 Imports System.IO
 Imports System.Text
+Imports jp.pelrora.LabelPrintClient.Z01I01V01.Configuration
+Imports jp.pelrora.LabelPrintClient.Z01I01V01.Forms
 Imports jp.pelrora.LabelPrintClient.Z01T01V02
 Imports Xunit
 
@@ -191,6 +193,61 @@ Public Class Part001ImportTests
             Context.Sql("delete from t070implistbody where syori_no = -1")
             Context.Sql("delete from t070implistheader where syori_no = -1")
             Context.Sql("delete from t070atcmst where kiji_cd = 'K599'")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DateButtonsFillTheFixedDates()
+        Using driver As New FormDriver, form = FormDriver.Open(New DataImportExportForm("1", "1", "420107Z01T01V02"))
+            For Each pair In {Tuple.Create(form.cmbHasoBi, form.txtHasoBi, form.btnHasoBi, "btnHasoBi_Click"),
+                              Tuple.Create(form.ShipDeadlineDropDown, form.txtSyukaBi, form.btnSyukaBi, "btnSyukaBi_Click"),
+                              Tuple.Create(form.cmbTochakuBi, form.txtTochakuBi, form.btnTochakuBi, "btnTochakuBi_Click")}
+                ' 固定値, then focus moves from the selector to its date button
+                pair.Item1.Focus()
+                pair.Item1.SelectedIndex = 1
+                pair.Item3.Focus()
+                Application.DoEvents()
+                driver.OnDialog(Of SubDateForm)(Sub(f)
+                                                    f.Controls.OfType(Of MonthCalendar)().First().SetDate(#12/24/2026#)
+                                                    f.DialogResult = DialogResult.OK
+                                                End Sub)
+                FormDriver.Invoke(form, pair.Item4, pair.Item3, EventArgs.Empty)
+                Assert.Equal("2026/12/24", pair.Item2.Text)
+                ' cancel keeps the date
+                driver.OnDialog(Of SubDateForm)(Sub(f) f.DialogResult = DialogResult.Cancel)
+                FormDriver.Invoke(form, pair.Item4, pair.Item3, EventArgs.Empty)
+                Assert.Equal("2026/12/24", pair.Item2.Text)
+            Next
+            Assert.Empty(driver.Messages)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FixedDateIsRequiredOnImport()
+        Using driver As New FormDriver, form = FormDriver.Open(New DataImportExportForm("1", "1", "420107Z01T01V02"))
+            form.txtPath.Text = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "data", "p001_shipments.csv")
+            form.cmbTochakuBi.SelectedIndex = 1
+            FormDriver.Invoke(form, "btnOk_Click", form.btnOk, EventArgs.Empty)
+            Assert.Equal({"到着期限日を入力してください。"}, driver.Messages)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnotherUsersLockRefusesAndStays()
+        Context.Sql("delete from t070xclctl where program_id = '420107Z01T01V025'")
+        Context.Sql("insert into t070xclctl (program_id, lock_kbn, machine_id, login_user_id, lock_time) values ('420107Z01T01V025', '1', 'other-pc', '9', now())")
+        SystemContext.SysInfo.SQLType = 1
+        Try
+            Using driver As New FormDriver, form = FormDriver.Open(New DataImportExportForm("1", "5", "420107Z01T01V02"))
+                form.cmbFilter.SelectedIndex = form.cmbFilter.FindStringExact("記事CSV")
+                form.txtPath.Text = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "data", "p001_articles.txt")
+                FormDriver.Invoke(form, "btnOk_Click", form.btnOk, EventArgs.Empty)
+                Assert.Contains(driver.Messages, Function(m) m.StartsWith("他の操作者が使用中です"))
+            End Using
+            Assert.Equal(1L, CLng(Context.Sql("select count(*) from t070xclctl where program_id = '420107Z01T01V025'")))
+        Finally
+            SystemContext.SysInfo.SQLType = 0
+            Context.Sql("delete from t070xclctl where program_id = '420107Z01T01V025'")
         End Try
     End Sub
 

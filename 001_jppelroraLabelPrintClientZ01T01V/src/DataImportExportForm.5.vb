@@ -24,6 +24,10 @@ Partial Public Class DataImportExportForm
     ''' <remarks></remarks>
     Protected Overrides Function CheckItem(ByVal argControl As Z01I01V01.Controls.IControlEx) As Boolean
 
+        ' These checks pair a selector with the value beside it (固定値 needs its date or code), so
+        ' they run from CheckGroup on 取込 only: on leaving the selector the value can't be set yet.
+        If Not m_IsCheckGroup Then Return MyBase.CheckItem(argControl)
+
         'Nothingチェック
         Select Case argControl.Id
             Case cmbFilter.Id
