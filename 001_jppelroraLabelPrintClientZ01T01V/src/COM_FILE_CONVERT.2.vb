@@ -700,6 +700,8 @@ Partial Public Class COM_FILE_CONVERT
         ' 120 read and 117 imported gives 3 not imported, whatever the warning count is.
         resultParams.Add("NOT_IMPORT_COUNT", m_Data_Cnt - m_Normal_Cnt)
         resultParams.Add("SYORI_NO", m_argSyoriNo)
+        ' 呼び出し元 (piImportCnt) へ件数を渡す。画面はこの後閉じられ、New はまだ戻っていない
+        m_Form_Status.m_OwnerForm._piImportCnt = m_Normal_Cnt
         If showResult Then
             resultForm = New ImportResultForm(m_argFilter, resultParams)
             resultForm.ShowDialog()

@@ -375,13 +375,16 @@ Partial Public Class COM_FILE_CONVERT
             End If
 
             app = CType(CreateObject("Excel.Application"), Global.Microsoft.Office.Interop.Excel.Application)
-            book = app.Workbooks.Open(filepath)
-            sheet = CType(book.Worksheets(0), Excel.Worksheet)
+            ' 退避した元のファイルは開かず、新しいブックの先頭シートへ 1 行目から書く。
+            ' srcList は見出し行を持たないので、見出し行数を引いた位置の行を取る
+            book = app.Workbooks.Add()
+            sheet = CType(book.Worksheets(1), Excel.Worksheet)
             Dim i As Integer = 0
             For Each row As Integer In rowList
-                Dim line As ArrayList = CType(srcList.Item(row), ArrayList)
+                Dim line As ArrayList = CType(srcList.Item(row - m_argColheader_Line_Cnt), ArrayList)
+                i += 1
                 For cellIndex As Integer = 0 To line.Count - 1
-                    CType(sheet.Cells(i, cellIndex), Excel.Range).Value2 = line(cellIndex)
+                    CType(sheet.Cells(i, cellIndex + 1), Excel.Range).Value2 = line(cellIndex)
                 Next
             Next
             book.SaveAs(filepath)
@@ -392,10 +395,10 @@ Partial Public Class COM_FILE_CONVERT
         Finally
             '終了処理
             If Not sheet Is Nothing Then
-                Marshal.FinalReleaseComObject(sheet)
+                If Marshal.IsComObject(sheet) Then Marshal.FinalReleaseComObject(sheet)
             End If
             If Not book Is Nothing Then
-                Marshal.FinalReleaseComObject(book)
+                If Marshal.IsComObject(book) Then Marshal.FinalReleaseComObject(book)
             End If
             If Not app Is Nothing Then
                 ' DisplayAlerts is turned off before Quit so Excel does not stop on a save
@@ -403,7 +406,7 @@ Partial Public Class COM_FILE_CONVERT
                 ' end.
                 app.DisplayAlerts = False
                 app.Quit()
-                Marshal.FinalReleaseComObject(app)
+                If Marshal.IsComObject(app) Then Marshal.FinalReleaseComObject(app)
             End If
 
             sheet = Nothing

@@ -556,19 +556,19 @@ Partial Public Class COM_FILE_CONVERT
                         If Not Sheet Is Nothing Then
                             ' Excel objects are released sheet first, then book, then
                             ' application. The book closes without saving.
-                            System.Runtime.InteropServices.Marshal.FinalReleaseComObject(Sheet)
+                            If System.Runtime.InteropServices.Marshal.IsComObject(Sheet) Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(Sheet)
                             Sheet = Nothing
                         End If
                         If Not Book Is Nothing Then
                             Book.Close(False)
-                            System.Runtime.InteropServices.Marshal.FinalReleaseComObject(Book)
+                            If System.Runtime.InteropServices.Marshal.IsComObject(Book) Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(Book)
                             Book = Nothing
                         End If
                         If Not app Is Nothing Then
                             app.DisplayAlerts = False
                             app.Workbooks.Close()
                             app.Quit()
-                            System.Runtime.InteropServices.Marshal.FinalReleaseComObject(app)
+                            If System.Runtime.InteropServices.Marshal.IsComObject(app) Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(app)
                             app = Nothing
                         End If
                         'GCの実行

@@ -309,7 +309,7 @@ Partial Public Class COM_FILE_OUT
                                 strHeadLine &= dataValue
                             Next
 
-                            If strHeadLine.EndsWith(",") Then strHeadLine = strHeadLine.Remove(strHeadLine.Length - 1, 1)
+                            If m_argKugiri <> "" AndAlso strHeadLine.EndsWith(m_argKugiri) Then strHeadLine = strHeadLine.Remove(strHeadLine.Length - m_argKugiri.Length)
                             strHeadLine &= m_Kaigyo_Kbn
                         Else
 
@@ -338,7 +338,7 @@ Partial Public Class COM_FILE_OUT
                                     strHeadLine &= dataValue
                                 Next
 
-                                If strHeadLine.EndsWith(",") Then strHeadLine = strHeadLine.Remove(strHeadLine.Length - 1, 1)
+                                If m_argKugiri <> "" AndAlso strHeadLine.EndsWith(m_argKugiri) Then strHeadLine = strHeadLine.Remove(strHeadLine.Length - m_argKugiri.Length)
                                 strHeadLine &= m_Kaigyo_Kbn
 
                             Next
@@ -366,8 +366,7 @@ Partial Public Class COM_FILE_OUT
                 Case "2" 'EXCEL
 
                     ' Excel操作を行うコンポーネントの作成 
-                    xlsCreater = New Excel.ApplicationClass()  'Excelアプリケーション
-                    xlsCreater = CreateObject("Excel.Application")
+                    xlsCreater = CreateObject("Excel.Application") 'Excelアプリケーション
 
                     xlsCreater.Visible = False 'Excel非表示
                     ' Alerts are turned off so SaveAs replaces an existing file without asking.
@@ -544,7 +543,8 @@ Partial Public Class COM_FILE_OUT
             MsgBox(ex.Message, MsgBoxStyle.Critical, "警告")
             Return False
         Finally
-
+            ' 途中で失敗しても Excel を終了する
+            If xlsCreater IsNot Nothing Then xlsCreater.Quit()
         End Try
     End Function
 

@@ -281,6 +281,8 @@ Partial Public Class COM_FILE_OUT
             Dim row_T070DpcPlnTrxHer As DataRow = dtT070DpcPlnTrxHer.Rows(rowCnt)
             Dim row_T070DpcPlnTrxHer_2 As DataRow = dtT070DpcPlnTrxHer_2.Rows(rowCnt)
             Dim row_T070DpcPlnTrxHer_3 As DataRow = dtT070DpcPlnTrxHer_3.Rows(rowCnt)
+            ' この見出しの行が _Sync に加わる位置 (明細ごとに行を出すときは複数行)
+            Dim syncStart As Integer = dtT070DpcPlnTrxHer_Sync.Rows.Count
 
             Dim rowArr() As DataRow = dtT070DpcPlnTrxBDw.Select("com_member_id = '" + DBHelper.GetString(row_T070DpcPlnTrxHer.Item("com_member_id")) + "' " & _
                                                                 " and com_pc_id = '" + DBHelper.GetString(row_T070DpcPlnTrxHer.Item("com_pc_id")) + "' " & _
@@ -413,23 +415,27 @@ Partial Public Class COM_FILE_OUT
 
             '相手先会員情報を取得する
             If motoMemberItem.Rows.Count > 0 Then
-                ' Lookup key is six trimmed fields joined by commas, with nulls as empty. For
-                ' example, "M1,P1,U1,,," is used when there are no receiver values. The receiver
-                ' lookup below uses the same key.
-                Dim moto_commemberID As String = Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer.Item("moto_commember_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer.Item("moto_pc_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer.Item("moto_login_user_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer_2.Item("saki_com_member_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer_2.Item("saki_com_pc_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer_2.Item("saki_login_user_id"), String.Empty).Trim()
+                ' Lookup key is the sender's member, PC and user, trimmed and joined by commas as in
+                ' VALUE_MEMBER, with nulls as empty, e.g. "M1,P1,U1". The receiver lookup below uses
+                ' the receiver's three.
+                Dim moto_commemberID As String = Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer.Item("moto_commember_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer.Item("moto_pc_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer.Item("moto_login_user_id"), String.Empty).Trim()
 
                 ' Only the first matching member is used.
                 Dim MotoMemberDataList() As DataRow = motoMemberItem.Select("VALUE_MEMBER = '" & moto_commemberID & "'")
                 If MotoMemberDataList.Length > 0 Then
-                    dtT070DpcPlnTrxHer_Sync.Rows(rowCnt).Item("moto_login_user_nm") = MotoMemberDataList(0).Item("DISPLAY_MEMBER")
+                    For i As Integer = syncStart To dtT070DpcPlnTrxHer_Sync.Rows.Count - 1
+                        dtT070DpcPlnTrxHer_Sync.Rows(i).Item("moto_login_user_nm") = MotoMemberDataList(0).Item("DISPLAY_MEMBER")
+                    Next
                 End If
             End If
 
             If sakiMemberItem.Rows.Count > 0 Then
-                Dim saki_commemberID As String = Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer.Item("moto_commember_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer.Item("moto_pc_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer.Item("moto_login_user_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer_2.Item("saki_com_member_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer_2.Item("saki_com_pc_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer_2.Item("saki_login_user_id"), String.Empty).Trim()
+                Dim saki_commemberID As String = Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer_2.Item("saki_com_member_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer_2.Item("saki_com_pc_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer_2.Item("saki_login_user_id"), String.Empty).Trim()
                 Dim SakiMemberDataList() As DataRow = sakiMemberItem.Select("VALUE_MEMBER = '" & saki_commemberID & "'")
                 If SakiMemberDataList.Length > 0 Then
-                    dtT070DpcPlnTrxHer_2_Sync.Rows(rowCnt).Item("saki_login_user_nm") = SakiMemberDataList(0).Item("DISPLAY_MEMBER")
+                    For i As Integer = syncStart To dtT070DpcPlnTrxHer_2_Sync.Rows.Count - 1
+                        dtT070DpcPlnTrxHer_2_Sync.Rows(i).Item("saki_login_user_nm") = SakiMemberDataList(0).Item("DISPLAY_MEMBER")
+                    Next
                 End If
             End If
 

@@ -49,13 +49,13 @@ Partial Public Class DataImportExportForm
     Private m_Filter As String = String.Empty
     Private m_Path As String = String.Empty
     ''' <summary>起動者機能</summary>
-    Private StartMode As Integer = 0
+    Public StartMode As Integer = 0
 
     Private Zenkokuflg As Boolean = False
 
     Private Chyokuflg As Boolean = False
 
-    Private _piImportCnt As Integer = -1
+    Friend _piImportCnt As Integer = -1
 
 #End Region
 

@@ -793,10 +793,10 @@ Public Class ErrorListKiji
         'エラーメッセージ制御
         If Me.Fields.Contains("cntsu") AndAlso Not (Me.Fields("cntsu") Is Nothing) Then
             Dim cnt As Integer = 0
-            ' A count that parses as zero or less marks the record as not imported. Text that does
+            ' A count of error rows (syusei_kbn 3) above zero marks the record as not imported. Text that does
             ' not parse clears the message. If cntsu is absent or Nothing, the text bound from
             ' MESSAGE stays as it is.
-            If Integer.TryParse(Me.Fields("cntsu").ToString, NumberStyles.Number, CultureInfo.CurrentCulture, cnt) AndAlso cnt <= 0 Then
+            If Integer.TryParse(Me.Fields("cntsu").ToString, NumberStyles.Number, CultureInfo.CurrentCulture, cnt) AndAlso cnt > 0 Then
                 TxtMessage.Text = "このレコードは取り込めませんでした。"
             Else
                 TxtMessage.Text = String.Empty

@@ -312,7 +312,7 @@ Public Class ErrorListKokyaku
         '
         'TxtCombmnCD
         '
-        Me.TxtCombmnCD.DataField = "login_user_cd"
+        Me.TxtCombmnCD.DataField = "login_user_id"
         Me.TxtCombmnCD.Height = 0.1574803!
         Me.TxtCombmnCD.Left = 0.7874016!
         Me.TxtCombmnCD.MultiLine = False
@@ -350,7 +350,7 @@ Public Class ErrorListKokyaku
         '
         'TxtComkykCD
         '
-        Me.TxtComkykCD.DataField = "login_group_cd"
+        Me.TxtComkykCD.DataField = "login_group_id"
         Me.TxtComkykCD.Height = 0.1574803!
         Me.TxtComkykCD.Left = 0.7874016!
         Me.TxtComkykCD.MultiLine = False
@@ -911,9 +911,9 @@ Public Class ErrorListKokyaku
         ' If the field is absent or Nothing, the message is left as it was.
         If Me.Fields.Contains("cntsu") AndAlso Not Me.Fields.Item("cntsu") Is Nothing Then
             Dim intCnt As Integer = 0
-            ' The message is shown only when the count parses to zero or less. An unparsable
-            ' count clears it, as a positive count does.
-            If Integer.TryParse(Me.Fields.Item("cntsu").ToString(), Globalization.NumberStyles.Number, System.Globalization.CultureInfo.CurrentCulture, intCnt) AndAlso intCnt <= 0 Then
+            ' cntsu counts the code's error rows (syusei_kbn 3): the message is shown only when it
+            ' parses to more than zero. An unparsable count clears it, as zero does.
+            If Integer.TryParse(Me.Fields.Item("cntsu").ToString(), Globalization.NumberStyles.Number, System.Globalization.CultureInfo.CurrentCulture, intCnt) AndAlso intCnt > 0 Then
                 Me.TxtMessage.Text = "このレコードは取り込めませんでした。"
             Else
                 Me.TxtMessage.Text = String.Empty

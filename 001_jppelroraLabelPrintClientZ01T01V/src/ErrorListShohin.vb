@@ -63,9 +63,9 @@ Public Class ErrorListShohin
         If MyBase.Fields.Contains("cntsu") AndAlso MyBase.Fields("cntsu") IsNot Nothing Then
             Dim cntsu As Integer = 0
 
-            ' Only a parsed count of zero or less prints the note; an unparsable value clears
+            ' Only a parsed count of error rows (syusei_kbn 3) above zero prints the note; an unparsable value clears
             ' it.
-            If Integer.TryParse(MyBase.Fields("cntsu").ToString, System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.CurrentCulture, cntsu) AndAlso cntsu <= 0 Then
+            If Integer.TryParse(MyBase.Fields("cntsu").ToString, System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.CurrentCulture, cntsu) AndAlso cntsu > 0 Then
                 Me.TxtMessage.Text = "このレコードは取り込めませんでした。"
             Else
                 Me.TxtMessage.Text = String.Empty

@@ -874,10 +874,10 @@ Public Class ErrorListShukka
     End Sub
 
     Private Sub GroupFooter1_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles GroupFooter1.Format
-        ' Same rule as the other error lists: the note is shown only when cntsu parses to zero or less.
+        ' Same rule as the other error lists: the note is shown only when cntsu (error rows, syusei_kbn 3) parses to more than zero.
         If Me.Fields.Contains("cntsu") AndAlso Not Me.Fields.Item("cntsu") Is Nothing Then
             Dim intCnt As Integer = 0
-            If Integer.TryParse(Me.Fields.Item("cntsu").ToString(), Globalization.NumberStyles.Number, System.Globalization.CultureInfo.CurrentCulture, intCnt) AndAlso intCnt <= 0 Then
+            If Integer.TryParse(Me.Fields.Item("cntsu").ToString(), Globalization.NumberStyles.Number, System.Globalization.CultureInfo.CurrentCulture, intCnt) AndAlso intCnt > 0 Then
                 Me.TxtMessage.Text = "このレコードは取り込めませんでした。"
             Else
                 Me.TxtMessage.Text = String.Empty

@@ -267,3 +267,54 @@ insert into t070mstcndcaptur values
 -- settings the import reads: 56 = amount limits (entry 5: the cash-on-delivery summary limit in constant01)
 insert into t070sigstgmst (sys_code_id, code_no, code_nm, constant01) values
   ('56', '5', '代引まとめ上限金額', '300000');
+
+-- part 001 (excel/export)
+-- an Excel import filter for products, and export filters (io_kbn 2) for data patterns 1-6: CSV / TSV, fixed-length
+-- text (data_form 3, item_len = width) and .xls (data_form 2); the header comes from the layout's field_janm, or
+-- for a format kind (format_sbt) from the code master 'フォーマット種別別見出し' (syscode2 = format kind, syscode3 = line)
+insert into t070mststginpoupher (com_member_id, com_pc_id, data_nm, io_kbn, data_type, data_ptn, file_path, format_sbt,
+  data_form, header_umu, colheader_line_cnt, sheet_nm, kugiri_kbn, kakomi_kbn, kaigyo_kbn, charset, todokesaki_upd_kbn,
+  goirainushi_upd_kbn, syukasaki_upd_kbn, shohin_upd_kbn, yuubin_sbt_trs_kbn, weight_unit, torikomi_cnd_kbn,
+  output_meisai, number_boxed_kbn)
+select '0000000001', '01', n, io, '1', p, '', f, df, h, h::numeric, sh, k, q, '3', cs, '0', '0', '0', '0', '0', '2', '0', '0', '0'
+from (values
+  ('商品Excel', '1', '4', '', '2', '1', null, null, '0', '1'),
+  ('発送予定CSV出力', '2', '1', 'O_YU-PRINT_SYUKKA', '1', '1', null, '1', '1', '1'),
+  ('発送履歴CSV出力', '2', '2', '', '1', '1', null, '1', '1', '3'),
+  ('顧客固定長出力', '2', '3', '', '3', '0', null, null, '0', '1'),
+  ('商品Excel出力', '2', '4', '', '2', '1', '商品', null, '0', '1'),
+  ('記事TSV出力', '2', '5', '', '1', '1', null, '2', '0', '3'),
+  ('届け先グループCSV出力', '2', '6', '', '1', '0', null, '3', '1', '3')
+) v(n, io, p, f, df, h, sh, k, q, cs);
+insert into t070mststginpoupbdw (com_member_id, com_pc_id, data_nm, io_kbn, data_type, data_ptn, renban, order_no,
+  field_nm, field_janm, item_pos, item_len, field_type, field_size_sys, field_size_deci, check_not_null, check_repeat,
+  trim_kbn, def_value, check_s, column_row_no, column_split_no)
+select '0000000001', '01', f, io, '1', p, pos, pos, n, j, pos, len, ty, len, 0, nn, nn, '1', null, null, 1, 1
+from (values
+  ('商品Excel', '1', '4', 1, 'shohin_cd', '商品コード', 20, '1', '1'),
+  ('商品Excel', '1', '4', 2, 'shohin_nm', '商品名', 50, '1', '1'),
+  ('商品Excel', '1', '4', 3, 'shohin_tanka', '単価', 8, '2', '0'),
+  ('発送予定CSV出力', '2', '1', 1, 'okyakusama_kanri_no', 'お客様管理番号', 20, '1', '0'),
+  ('発送予定CSV出力', '2', '1', 2, 'todoke_kokyaku1_nm', 'お届け先名1', 40, '1', '0'),
+  ('発送予定CSV出力', '2', '1', 3, 'shohin_nm#1', '品名1', 50, '1', '0'),
+  ('発送予定CSV出力', '2', '1', 4, 'shohin_suryo#1', '数量1', 5, '2', '0'),
+  ('発送履歴CSV出力', '2', '2', 1, 'okyakusama_kanri_no', 'お客様管理番号', 20, '1', '0'),
+  ('発送履歴CSV出力', '2', '2', 2, 'todoke_kokyaku1_nm', 'お届け先名1', 40, '1', '0'),
+  ('顧客固定長出力', '2', '3', 1, 'kokyaku_key_cd', '顧客コード', 10, '1', '0'),
+  ('顧客固定長出力', '2', '3', 2, 'kokyaku1_nm', '顧客名1', 20, '1', '0'),
+  ('顧客固定長出力', '2', '3', 3, 'kokyaku_tel', '電話番号', 13, '1', '0'),
+  ('商品Excel出力', '2', '4', 1, 'shohin_cd', '商品コード', 20, '1', '0'),
+  ('商品Excel出力', '2', '4', 2, 'shohin_nm', '商品名', 50, '1', '0'),
+  ('商品Excel出力', '2', '4', 3, 'shohin_tanka', '単価', 8, '2', '0'),
+  ('記事TSV出力', '2', '5', 1, 'kiji_cd', '記事コード', 10, '1', '0'),
+  ('記事TSV出力', '2', '5', 2, 'kiji_nm', '記事名', 40, '1', '0'),
+  ('届け先グループCSV出力', '2', '6', 1, 'todoke_group_cd', '届け先グループコード', 10, '1', '0'),
+  ('届け先グループCSV出力', '2', '6', 2, 'kokyaku_long_cd', '顧客コード', 20, '1', '0')
+) v(f, io, p, pos, n, j, len, ty, nn);
+-- a computed column (@@_ tag, read only for data patterns 1/2 with a format kind) and its header line
+insert into t070mststgauxinpoupbdw (com_member_id, com_pc_id, data_nm, io_kbn, renban, field_nm, item_fix, column_seq_no,
+  column_len, column_row_no, column_split_no) values
+  ('0000000001', '01', '発送予定CSV出力', '2', 5, '_itemfix', '@@_eb発行種別', 5, 0, 1, 1);
+insert into t070codmst (syscode1, syscode2, syscode3, code_no, code_nm, code_ryaku_nm, sort_no, apl_stt_ymd, apl_tmt_ymd)
+select 'フォーマット種別別見出し', 'O_YU-PRINT_SYUKKA', '01', o::text, x, x, o, 20000101, 99991231
+from unnest(array['お客様管理番号', 'お届け先名', '品名', '数量', '発行種別']) with ordinality u(x, o);

@@ -16,9 +16,13 @@ Namespace Z01I01V01.Entity
             End Get
         End Property
 
-        ''' <summary>ログイン中の会員・PC の明細 (where は "AND ..." の条件、from は ",表" の追加)</summary>
+        ''' <summary>
+        ''' ログイン中の会員・PC の明細 (where は "AND ..." の条件、from は ",表" の追加)。primary_key は
+        ''' 会員・PC・グループ・ユーザー・管理番号と 9 桁に詰めた明細番号をつないだ行のキー
+        ''' </summary>
         Public Shared Function GetT070DpcPlnTrxBDwData(ByVal dba As DataAccess, ByVal where As String, ByVal from As String) As DataTable
-            Return FillWith(dba, "SELECT T070DpcPlnTrxBDw.* FROM T070DpcPlnTrxBDw " & from & " WHERE T070DpcPlnTrxBDw.com_member_id = :member" &
+            Return FillWith(dba, "SELECT T070DpcPlnTrxBDw.*, concat(T070DpcPlnTrxBDw.com_member_id, T070DpcPlnTrxBDw.com_pc_id, T070DpcPlnTrxBDw.login_group_id," &
+                            " T070DpcPlnTrxBDw.login_user_id, T070DpcPlnTrxBDw.kanri_no, rpad(T070DpcPlnTrxBDw.meisai_no, 9)) AS primary_key FROM T070DpcPlnTrxBDw " & from & " WHERE T070DpcPlnTrxBDw.com_member_id = :member" &
                             " AND T070DpcPlnTrxBDw.com_pc_id = :pc " & where & " ORDER BY T070DpcPlnTrxBDw.kanri_no, T070DpcPlnTrxBDw.meisai_no",
                             "member", SystemContext.ComMemberID, "pc", SystemContext.ComPcID)
         End Function

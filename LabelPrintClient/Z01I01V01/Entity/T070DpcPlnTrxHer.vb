@@ -101,12 +101,12 @@ Namespace Z01I01V01.Entity
             End Get
         End Property
 
-        ''' <summary>ヘッダ n の行 (ログイン中の会員・PC。where は "AND ..." の条件で、ヘッダ 1～3 を表名で使える。from は ",表" の追加)</summary>
+        ''' <summary>ヘッダ n の行 (ログイン中の会員・PC。where は "AND ..." の条件で、ヘッダ 1～3 を表名で使える。from は ",表" の追加)。空の primary_key 列つき (出力が行の組のキーを入れる)</summary>
         Private Shared Function GetHer(ByVal n As Integer, ByVal dba As Byd.Connection.DataAccess, ByVal where As String, ByVal from As String) As DataTable
             Dim keys As String = " AND {0}.com_member_id = {1}.com_member_id AND {0}.com_pc_id = {1}.com_pc_id AND {0}.login_group_id = {1}.login_group_id" &
                                  " AND {0}.login_user_id = {1}.login_user_id AND {0}.kanri_no = {1}.kanri_no AND {0}.meisai_no = {1}.meisai_no" &
                                  " AND {0}.meisai_eda_no = {1}.meisai_eda_no"
-            Return FillWith(dba, "SELECT T070DpcPlnTrxHer_" & n & ".* FROM T070DpcPlnTrxHer_1, T070DpcPlnTrxHer_2, T070DpcPlnTrxHer_3 " & from &
+            Return FillWith(dba, "SELECT T070DpcPlnTrxHer_" & n & ".*, '' AS primary_key FROM T070DpcPlnTrxHer_1, T070DpcPlnTrxHer_2, T070DpcPlnTrxHer_3 " & from &
                             " WHERE T070DpcPlnTrxHer_1.com_member_id = :member AND T070DpcPlnTrxHer_1.com_pc_id = :pc" &
                             String.Format(keys, "T070DpcPlnTrxHer_2", "T070DpcPlnTrxHer_1") & String.Format(keys, "T070DpcPlnTrxHer_3", "T070DpcPlnTrxHer_1") &
                             " " & where & " ORDER BY T070DpcPlnTrxHer_1.kanri_no, T070DpcPlnTrxHer_1.meisai_no, T070DpcPlnTrxHer_1.meisai_eda_no",

@@ -45,9 +45,9 @@ Namespace Z01I01V01.Entity
             Return Items(dataNm, dataPtn, ioKbn, "b.order_no, b.renban")
         End Function
 
-        ''' <summary>最大の項目位置 (1行: max_item_pos)</summary>
+        ''' <summary>最大の項目位置 (1行: item_pos)</summary>
         Public Shared Function SelectInOutBTblMaxPos(ByVal dataNm As String, ByVal dataPtn As String, ByVal ioKbn As String) As DataTable
-            Return Fill("SELECT max(item_pos) AS max_item_pos FROM T070MstStgInpOupBDw WHERE com_member_id = :member AND com_pc_id = :pc AND data_nm = :nm" &
+            Return Fill("SELECT max(item_pos) AS item_pos FROM T070MstStgInpOupBDw WHERE com_member_id = :member AND com_pc_id = :pc AND data_nm = :nm" &
                         " AND io_kbn = :io AND (:ptn = '' OR data_ptn = :ptn)",
                         "member", SystemContext.ComMemberID, "pc", SystemContext.ComPcID, "nm", dataNm, "ptn", If(dataPtn, String.Empty), "io", ioKbn)
         End Function
