@@ -113,6 +113,24 @@ Public Class Part001ImportTests
     End Sub
 
     <Fact>
+    Public Sub ShipmentsInRepeatedBlocksAndHeaderDetailLayouts()
+        DeleteShipments("R1")
+        DeleteShipments("L1")
+        Dim sjis = Encoding.GetEncoding("Shift_JIS")
+        ' layout 2 is read in the system's default encoding, whatever the filter's charset (COM_FILE_CONVERT.3.vb)
+        Import("1", "発送予定明細繰返し", Encoding.Default, "R101,100-0001,東京都千代田区千代田1-1,山田太郎,りんご,2,みかん,3", "R102,,,鈴木花子,なし,1,,")
+        Import("1", "発送予定ヘッダ明細", sjis, "H,L101,100-0001,東京都千代田区千代田1-1,山田太郎", "D,りんご,2", "D,みかん,3",
+               "H,L102,104-0061,東京都中央区銀座1-1,鈴木花子", "D,なし,1")
+        ' one shipment per line (layout 2) or per header line (layout 3), one detail row per block or detail line
+        For Each expected In {"R101:りんご2,みかん3", "L101:りんご2,みかん3", "L102:なし1"}
+            Dim key As String = expected.Split(":"c)(0)
+            Assert.Equal(expected, key & ":" & CStr(Context.Sql("select string_agg(b.shohin_nm || b.shohin_suryo, ',' order by b.meisai_no) from t070dpcplntrxbdw b" &
+                                                                " join t070dpcplntrxher_1 h using (kanri_no) where h.okyakusama_kanri_no = :k", "k", key)))
+        Next
+        Assert.Null(Shipment("kanri_no", "R102"))
+    End Sub
+
+    <Fact>
     Public Sub ShipmentUpdatesProductMaster()
         Context.Sql("delete from t070pdtmst where shohin_cd like 'M9%'")
         Context.Sql("insert into t070pdtmst (com_member_id, com_pc_id, login_group_id, login_user_id, shohin_cd, shohin_nm, del_kbn, toroku_ymd)" &

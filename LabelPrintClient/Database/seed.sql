@@ -269,6 +269,32 @@ from (values
   ('商品固定長', '4', 2, 'shohin_nm', '商品名', 'T070PdtMst', 11, 20, '1', 20, '1', '0', null),
   ('商品固定長', '4', 3, 'shohin_tanka', '単価', 'T070PdtMst', 31, 10, '2', 8, '0', '0', null)
 ) v(f, p, r, n, j, t, pos, len, ty, sz, nn, rp, d);
+-- shipment filters in record layouts 2 (kotei_*: the line repeats 2 blocks of 2 items from column 5; the import reads
+-- this layout in the system encoding, so no charset) and 3 (rech_*: the
+-- line kind in column 1, H header and D detail; hb_kbn tells which line an item is read from)
+insert into t070mststginpoupher (com_member_id, com_pc_id, data_nm, io_kbn, data_type, data_ptn, format_sbt, data_form,
+  header_umu, colheader_line_cnt, kotei_pos, kotei_reccnt, kotei_itemcnt, rech_pos, rech_kbn, recb_kbn, kugiri_kbn,
+  kakomi_kbn, kaigyo_kbn, charset, todokesaki_upd_kbn, goirainushi_upd_kbn, syukasaki_upd_kbn, shohin_upd_kbn,
+  yuubin_sbt_trs_kbn, weight_unit, torikomi_cnd_kbn) values
+  ('0000000001', '01', '発送予定明細繰返し', '1', '2', '1', '0', '1', '0', 0, 5, 2, 2, null, null, null, '1', '0', '1', null,
+   '4', '4', '4', '4', '2', '2', '0'),
+  ('0000000001', '01', '発送予定ヘッダ明細', '1', '3', '1', '0', '1', '0', 0, null, null, null, 1, 'H', 'D', '1', '0', '1', '1',
+   '4', '4', '4', '4', '2', '2', '0');
+insert into t070mststginpoupbdw (com_member_id, com_pc_id, data_nm, io_kbn, data_type, data_ptn, renban, order_no,
+  field_nm, field_janm, table_nm, item_pos, hb_kbn, item_fix, field_type, field_size_sys, field_size_deci, check_not_null,
+  check_repeat, trim_kbn, check_s)
+select '0000000001', '01', f, '1', l, '1', r, r, n, j, '出荷予定トラン', case when l = '2' then pos2 else pos3 end, h, x, ty, 40, 0,
+  nn, '0', '1', '-1'
+from (values ('発送予定明細繰返し', '2'), ('発送予定ヘッダ明細', '3')) filter(f, l), (values
+  (1, 'okyakusama_kanri_no', 'お客様管理番号', 1, 2, 'H', null, '1', '0'),
+  (2, 'todoke_kokyaku_zip', 'お届け先郵便番号', 2, 3, 'H', null, '1', '1'),
+  (3, 'todoke_kokyaku_adr1', 'お届け先住所1', 3, 4, 'H', null, '1', '1'),
+  (4, 'todoke_kokyaku1_nm', 'お届け先名1', 4, 5, 'H', null, '1', '1'),
+  (5, 'shohin_nm', '品名', 5, 2, 'D', null, '1', '0'),
+  (6, 'shohin_suryo', '数量', 6, 3, 'D', null, '2', '0'),
+  (7, 'yubin_sbt', '郵便物種別', null, null, 'H', '0', '1', '0'),
+  (8, 'input_kbn', '入力区分', null, null, 'H', null, '1', '0')
+) v(r, n, j, pos2, pos3, h, x, ty, nn);
 -- code conversion (exchange_code_sbt 1 = yubin_sbt) and import conditions used by the shipment filter
 insert into t070mstconvrncod values
   ('0000000001', '01', '発送予定CSV', '1', 'P', '0');
