@@ -226,15 +226,15 @@ Public Class Part001ImportTests
                 pair.Item3.Focus()
                 Application.DoEvents()
                 driver.OnDialog(Of SubDateForm)(Sub(f)
-                                                    f.Controls.OfType(Of MonthCalendar)().First().SetDate(#12/24/2026#)
-                                                    f.DialogResult = DialogResult.OK
+                                                    f.Controls.OfType(Of Button)().First(Function(b) b.Visible AndAlso b.Text = "24").PerformClick()
                                                 End Sub)
                 FormDriver.Invoke(form, pair.Item4, pair.Item3, EventArgs.Empty)
-                Assert.Equal("2026/12/24", pair.Item2.Text)
+                Dim picked As String = New Date(Date.Today.Year, Date.Today.Month, 24).ToString("yyyy/MM/dd")
+                Assert.Equal(picked, pair.Item2.Text)
                 ' cancel keeps the date
                 driver.OnDialog(Of SubDateForm)(Sub(f) f.DialogResult = DialogResult.Cancel)
                 FormDriver.Invoke(form, pair.Item4, pair.Item3, EventArgs.Empty)
-                Assert.Equal("2026/12/24", pair.Item2.Text)
+                Assert.Equal(picked, pair.Item2.Text)
             Next
             Assert.Empty(driver.Messages)
         End Using

@@ -38,12 +38,14 @@ Namespace Z01I01V01.Forms
     End Class
 
     ''' <summary>
-    ''' 日付の選択 (OK で SelectDate に選んだ日付)
+    ''' 日付の選択 (月の日付ボタンから選ぶ。OK で SelectDate に選んだ日付)
     ''' </summary>
     Public Class SubDateForm
         Inherits Form
 
-        Private ReadOnly m_Calendar As New MonthCalendar
+        Private ReadOnly m_Month As New Label With {.Location = New Point(40, 8), .Size = New Size(170, 24), .TextAlign = ContentAlignment.MiddleCenter}
+        Private ReadOnly m_Days As New List(Of Button)
+        Private m_First As Date
 
         Public Property SelectDate As Date = Date.Today
 
@@ -53,27 +55,42 @@ Namespace Z01I01V01.Forms
             StartPosition = FormStartPosition.CenterParent
             MaximizeBox = False
             MinimizeBox = False
-            m_Calendar.MaxSelectionCount = 1
-            m_Calendar.Location = New Point(8, 8)
-            Dim ok As New Button With {.Text = "OK", .DialogResult = DialogResult.OK}
-            Dim cancel As New Button With {.Text = "キャンセル", .DialogResult = DialogResult.Cancel}
-            Controls.Add(m_Calendar)
-            ok.Location = New Point(8, m_Calendar.Bottom + 8)
-            cancel.Location = New Point(ok.Right + 8, ok.Top)
-            Controls.Add(ok)
+            Dim previous As New Button With {.Text = "◀", .Location = New Point(8, 8), .Size = New Size(30, 24)}
+            Dim [next] As New Button With {.Text = "▶", .Location = New Point(212, 8), .Size = New Size(30, 24)}
+            AddHandler previous.Click, Sub(sender, e) ShowMonth(m_First.AddMonths(-1))
+            AddHandler [next].Click, Sub(sender, e) ShowMonth(m_First.AddMonths(1))
+            Controls.AddRange(New Control() {previous, m_Month, [next]})
+            For i As Integer = 0 To 6
+                Controls.Add(New Label With {.Text = "日月火水木金土".Substring(i, 1), .Location = New Point(8 + i * 34, 38), .Size = New Size(32, 18),
+                                             .TextAlign = ContentAlignment.MiddleCenter})
+            Next
+            For i As Integer = 0 To 41
+                Dim day As New Button With {.Location = New Point(8 + (i Mod 7) * 34, 58 + (i \ 7) * 26), .Size = New Size(32, 24)}
+                AddHandler day.Click, Sub(sender, e)
+                                          SelectDate = CDate(CType(sender, Button).Tag)
+                                          DialogResult = DialogResult.OK
+                                      End Sub
+                m_Days.Add(day)
+                Controls.Add(day)
+            Next
+            Dim cancel As New Button With {.Text = "キャンセル", .DialogResult = DialogResult.Cancel, .Location = New Point(162, 218), .Size = New Size(80, 24)}
             Controls.Add(cancel)
-            AcceptButton = ok
             CancelButton = cancel
-            ClientSize = New Size(Math.Max(m_Calendar.Width, cancel.Right) + 16, ok.Bottom + 8)
-            AddHandler m_Calendar.DateSelected, Sub(sender, e)
-                                                    SelectDate = e.Start
-                                                    DialogResult = DialogResult.OK
-                                                End Sub
+            ClientSize = New Size(250, 250)
+            ShowMonth(Date.Today)
         End Sub
 
-        Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
-            If DialogResult = DialogResult.OK Then SelectDate = m_Calendar.SelectionStart.Date
-            MyBase.OnFormClosing(e)
+        ''' <summary>day を含む月の日付ボタンを並べる</summary>
+        Private Sub ShowMonth(ByVal day As Date)
+            m_First = New Date(day.Year, day.Month, 1)
+            m_Month.Text = m_First.ToString("yyyy年M月")
+            Dim start As Date = m_First.AddDays(-CInt(m_First.DayOfWeek))
+            For i As Integer = 0 To 41
+                Dim d As Date = start.AddDays(i)
+                m_Days(i).Text = d.Day.ToString()
+                m_Days(i).Tag = d
+                m_Days(i).Visible = d.Month = m_First.Month
+            Next
         End Sub
     End Class
 
