@@ -7,6 +7,10 @@ Imports Xunit
 <Collection("db")>
 Public Class Part002ListTests
 
+    Public Sub New()
+        Context.Login()
+    End Sub
+
     ''' <summary>Adds a shipment of the seeded user (header tables _1/_2/_3 and one body row) and returns its kanri_no.</summary>
     Friend Shared Function AddShipment(ByVal kanri As String, ByVal name As String, Optional ByVal printNo As String = "1100510",
                                        Optional ByVal yubin As String = "0", Optional ByVal delKbn As String = "0") As String

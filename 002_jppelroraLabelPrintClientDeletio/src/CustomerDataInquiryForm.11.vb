@@ -95,6 +95,11 @@ Partial Public Class CustomerDataInquiryForm
                 Exit Sub
             End If
 
+            If String.IsNullOrEmpty(selectedComPrintNo) Then
+                MessageBox.Show(MessageManger.GetMessage("E0742019009", "送り状種類"), "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
+            End If
+
             ' The management-report number skips every check below. It only passes the selected
             ' kanri_no values to the report form.
             If selectedComPrintNo = "0000000" Then
@@ -131,8 +136,8 @@ Partial Public Class CustomerDataInquiryForm
 
                     ' The table is a copy of the rows the grid view shows, in view order. A
                     ' position in dt plus 1 therefore matches the frgGrid row number, because the
-                    ' loops above start at grid row 1. A DBNull in 選択 does not count as selected.
-                    If dt.AsEnumerable().Count(Function(selRow) selRow("選択").Equals(True)) = 0 Then
+                    ' loops above start at grid row 1. 選択 holds the text "True" on ticked rows.
+                    If dt.AsEnumerable().Count(Function(selRow) selRow("選択").ToString() = "True") = 0 Then
                         Dim dataTableMsg As String = MessageManger.GetMessage("E0742019009", "印刷対象データ")
                         MessageBox.Show(dataTableMsg, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Return
@@ -212,8 +217,10 @@ Partial Public Class CustomerDataInquiryForm
                     dtUserLinMstData1A = Entity.T070UsrLinMst.GetUserLinMstData()
                     drsUser1A = dtUserLinMstData1A.Select("login_user_id = '" & strLoginUserID1A & "'")
                     'DB検索キー設定
-                    strKanriNo = drsUser1A(0)("branch_kokyaku_key_cd").ToString().Trim()
-                    strBranchShopKbn = drsUser1A(0)("branchshop_kbn").ToString().Trim()
+                    If drsUser1A.Length > 0 Then
+                        strKanriNo = drsUser1A(0)("branch_kokyaku_key_cd").ToString().Trim()
+                        strBranchShopKbn = drsUser1A(0)("branchshop_kbn").ToString().Trim()
+                    End If
 
                     Dim dt_user1A As DataTable = Entity.T070CliMst.GetBranchKokyakuByID(strKanriNo, strLoginUserID1A, strLoginGroupID1A, "1", Nothing)
                     '出店者情報に登録されている場合
@@ -227,7 +234,7 @@ Partial Public Class CustomerDataInquiryForm
                     Dim flgOver1000 As Boolean = False
 
                     '選択されている行を取出す
-                    For Each row As DataRow In dt.Select("[選択] = True")
+                    For Each row As DataRow In dt.Select("[選択] = 'True'")
                         ' This 1-based position does two jobs. It is the grid row to focus on an
                         ' error, and it is the seq_no used later to put the rows back into grid
                         ' order.
@@ -324,7 +331,7 @@ Partial Public Class CustomerDataInquiryForm
                             '連結存在しない場合
                         Else
                             '連結存在する場合
-                            For Each row1 As DataRow In dt.Select("[選択] = False and syuyaku_kanri_no = '" & strAddKanri & "'")
+                            For Each row1 As DataRow In dt.Select("[選択] <> 'True' and syuyaku_kanri_no = '" & strAddKanri & "'")
                                 Dim intRowSeqNo As Integer = dt.Rows.IndexOf(row1) + 1
                                 '集約分印刷の選択をチェックしていなかった時に表示
                                 If chk Then
@@ -376,7 +383,7 @@ Partial Public Class CustomerDataInquiryForm
                             '連結存在しない場合
                         Else
                             '連結存在する場合
-                            For Each row1 As DataRow In dt.Select("[選択] = False and yuso_kosu_syuyaku_no = '" & strAddKanri & "'")
+                            For Each row1 As DataRow In dt.Select("[選択] <> 'True' and yuso_kosu_syuyaku_no = '" & strAddKanri & "'")
                                 Dim intRowSeqNo As Integer = dt.Rows.IndexOf(row1) + 1
                                 '集約分印刷の選択をチェックしていなかった時に表示
                                 If chk Then

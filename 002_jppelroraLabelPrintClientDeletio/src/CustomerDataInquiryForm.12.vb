@@ -113,6 +113,8 @@ Partial Public Class CustomerDataInquiryForm
             Dim dd As DropDown = CType(sender, DropDown)
             If dd.SelectedValue Is Nothing OrElse String.IsNullOrEmpty(dd.SelectedValue.ToString.Trim) Then
                 'すべて選択時
+                selectedComPrintNo = String.Empty
+                selectedComPrintName = String.Empty
                 frgGrid.DataSource = _OriginalData
                 lblRowCnt.Text = String.Format("表示件数：{0}", _OriginalData.Rows.Count.ToString("#,##0"))
                 '色付け
@@ -283,6 +285,7 @@ Partial Public Class CustomerDataInquiryForm
                                         Dim strKANRI As String = Utility.Core.ReplaceNullValueAsString(frgGrid(matomeaterstrrow, "kanri_no"), String.Empty)
                                         arrT070.Rows.Add(cnt1, strKANRI)
                                         cnt1 = cnt1 + 1
+                                        Exit For
                                     End If
                                 Next
                             End If

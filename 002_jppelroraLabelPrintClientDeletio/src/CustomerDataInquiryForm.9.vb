@@ -546,6 +546,7 @@ Partial Public Class CustomerDataInquiryForm
                                 Dim strKanriNo As String = Utility.Core.ReplaceNullValueAsString(frgGrid.Item(intCnt, "kanri_no"), String.Empty)
                                 wk_dt.Rows.Add(wkSort, strKanriNo)
                                 wkSort += 1
+                                Exit For
                             End If
                         Next
                     End If

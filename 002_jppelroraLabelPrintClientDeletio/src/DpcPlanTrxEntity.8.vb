@@ -160,6 +160,9 @@ Partial Public Class DpcPlanTrxEntity
                     ''品名コード
                     unchinParam.kamotsushohin_cd = Core.ReplaceNullValueAsString(kamotsu("kamotsu_shohin_cd"), String.Empty)
 
+                    ' The source codes come from the first kamotsulist row, and its shop company and shop
+                    ' codes are passed in the sender prefecture and city fields.
+                    If kamotsulist.Rows.Count > 0 Then
                     ''実績作成元企業CD 
                     unchinParam.EntCod = Core.ReplaceNullValueAsString(kamotsulist.Rows(0).Item("ent_cod"), String.Empty)
 
@@ -172,10 +175,6 @@ Partial Public Class DpcPlanTrxEntity
                     ''実績作成元部門２CD
                     unchinParam.Dep002Cod = Core.ReplaceNullValueAsString(kamotsulist.Rows(0).Item("dep002_cod"), String.Empty)
 
-
-                    ' The shop company and shop codes are passed in the sender prefecture and
-                    ' city fields.
-                    If kamotsulist.Rows.Count > 0 Then
                         unchinParam.sashidashi_ken_jis = Core.ReplaceNullValueAsString(kamotsulist.Rows(0)("shop_cop_cd"), String.Empty)
                         unchinParam.sashidashi_shiku_jis = Core.ReplaceNullValueAsString(kamotsulist.Rows(0)("shop_cd"), String.Empty)
                     Else

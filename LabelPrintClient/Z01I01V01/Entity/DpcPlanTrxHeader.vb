@@ -59,7 +59,7 @@ Namespace Z01I01V01.Entity
 
         ''' <summary>行の値でヘッダ項目を埋める (NULL やない列は空文字、日時は yyyy/MM/dd HH:mm:ss)</summary>
         Public Shared Function CreateTransactionStructure(ByVal row As DataRow) As T070DpcPlnTrxData
-            Dim boxed As Object = New HeadRow
+            Dim boxed As ValueType = New HeadRow
             For Each field In GetType(HeadRow).GetFields()
                 Dim value As Object = If(row.Table.Columns.Contains(field.Name), row(field.Name), Nothing)
                 field.SetValue(boxed, If(TypeOf value Is Date, CDate(value).ToString("yyyy/MM/dd HH:mm:ss"), Core.ReplaceNullValueAsString(value, String.Empty)))
