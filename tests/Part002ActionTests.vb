@@ -72,7 +72,7 @@ Public Class Part002ActionTests
                 Tick(form, "D7-L")
                 Click(form, "fncDelete")
                 Assert.Equal("0", Value("SELECT del_kbn FROM T070DpcPlnTrxHer_3 WHERE kanri_no = :kanri", "D7-L"))
-                Assert.Contains(driver.Messages, Function(m) m.StartsWith("エラー"))
+                Assert.Contains(driver.Messages, Function(m) m.StartsWith("他の端末"))
             End Using
         Finally
             Context.Sql("DELETE FROM T070XclCtl WHERE machine_id = 'OTHER'")
@@ -105,7 +105,7 @@ Public Class Part002ActionTests
             Tick(form, "D8-R")
             Click(form, "fncModify")
             Assert.Equal("1", Value("SELECT del_kbn FROM T070DpcPlnTrxHer_3 WHERE kanri_no = :kanri", "D8-R"))
-            Assert.Contains(driver.Messages, Function(m) m.StartsWith("エラー"))
+            Assert.Contains("同一のお問い合わせ番号のデータが存在するので元に戻すことはできません。", driver.Messages)
             Context.Sql("UPDATE T070DpcPlnTrxHer_1 SET tsuiseki_no = '888800000002' WHERE kanri_no = 'D8-LIVE'")
             form.btnSearch.PerformClick()
             Tick(form, "D8-R")
@@ -140,7 +140,7 @@ Public Class Part002ActionTests
                                                  End Sub)
             Click(form, "fncNewYuPack")
             Assert.False(opened)
-            Assert.Contains(driver.Messages, Function(m) m.StartsWith("エラー"))
+            Assert.Contains("出店者の連携情報が登録されていません。", driver.Messages)
         End Using
     End Sub
 
@@ -293,7 +293,7 @@ Public Class Part002ActionTests
                 Tick(form, "D17-S")
                 form.OkurijyoPrint.cmdOkurijyo.PerformClick()
                 Assert.DoesNotContain("D17-S", Shown(form))
-                Assert.Equal({"情報 OK"}, driver.Messages)
+                Assert.Equal({"送信処理が正常に終了しました。"}, driver.Messages)
             End Using
         Finally
             Context.Sql("UPDATE T070MemberDic SET env_kbn = '1' WHERE com_member_id = '0000000001'")
@@ -319,7 +319,7 @@ Public Class Part002ActionTests
             Tick(form, "D17-N")
             form.OkurijyoPrint.cmdOkurijyo.PerformClick()
             Assert.Equal(2, driver.Messages.Count)
-            Assert.All(driver.Messages, Sub(m) Assert.StartsWith("エラー", m))
+            Assert.Equal({"印刷対象データがありません。", "送り状種類がありません。"}, driver.Messages)
             Assert.Equal(0, previews)
         End Using
         Assert.Equal("", Value("SELECT tsuiseki_no FROM T070DpcPlnTrxHer_1 WHERE kanri_no = :kanri", "D17-N"))
@@ -361,7 +361,7 @@ Public Class Part002ActionTests
             Using driver As New FormDriver, form = FormDriver.Open(New CustomerDataInquiryForm("0"))
                 form.SakiDataRecv()
                 Assert.True(CenterServiceAction.SyukaDataRcvCnt >= 1)
-                Assert.Contains(driver.Messages, Function(m) m.StartsWith("情報"))
+                Assert.Contains("出荷先データを受信しました。", driver.Messages)
             End Using
             Assert.Equal("受信 一", Context.Sql("SELECT todoke_kokyaku1_nm FROM T070DpcPlnTrxHer_1 WHERE com_member_id = '0000000001' AND kanri_no = 'D19-A'"))
             Assert.Equal("0000000007", Context.Sql("SELECT moto_commember_id FROM T070DpcPlnTrxHer_1 WHERE com_member_id = '0000000001' AND kanri_no = 'D19-A'"))
@@ -385,7 +385,7 @@ Public Class Part002ActionTests
                                                                 End Sub))
             Tick(form, "D26-A")
             Click(form, "fncChangeYusoKosu")
-            Assert.Contains(driver.Messages, Function(m) m.StartsWith("エラー"))
+            Assert.Contains("発送予定日時を入力してください。", driver.Messages)
         End Using
         Assert.Equal("0", Value("SELECT del_kbn FROM T070DpcPlnTrxHer_3 WHERE kanri_no = :kanri", "D26-A"))
     End Sub
