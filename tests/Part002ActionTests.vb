@@ -29,11 +29,6 @@ Public Class Part002ActionTests
         FormDriver.Invoke(form.frgGrid, "OnCellContentClick", New DataGridViewCellEventArgs(form.frgGrid.Cols("選択").Index - 1, row - 1))
     End Sub
 
-    ''' <summary>Runs the steps on the dialog once the driver's tick has returned, so message boxes they open are answered.</summary>
-    Private Shared Sub Later(ByVal dialog As Form, ByVal steps As Action)
-        dialog.BeginInvoke(steps)
-    End Sub
-
     Private Shared Sub Click(ByVal form As Form, ByVal name As String)
         Dim button As Button = CType(form.Controls.Find(name, True)(0), Button)
         Assert.True(button.Enabled, name & " is disabled")
@@ -72,7 +67,7 @@ Public Class Part002ActionTests
                 Tick(form, "D7-L")
                 Click(form, "fncDelete")
                 Assert.Equal("0", Value("SELECT del_kbn FROM T070DpcPlnTrxHer_3 WHERE kanri_no = :kanri", "D7-L"))
-                Assert.Contains(driver.Messages, Function(m) m.StartsWith("他の端末"))
+                Assert.Equal({"他の端末 (OTHER ユーザー 9) が処理中のデータです。しばらくしてから再度実行してください。"}, driver.Messages)
             End Using
         Finally
             Context.Sql("DELETE FROM T070XclCtl WHERE machine_id = 'OTHER'")
@@ -85,9 +80,9 @@ Public Class Part002ActionTests
         Using driver As New FormDriver, form = FormDriver.Open(New CustomerDataInquiryForm("0"))
             Dim handed As New List(Of String)
             driver.OnDialog(Of H02P01V01.MainForm)(Sub(f)
-                                                     handed.AddRange(f.Records.Rows.Cast(Of DataRow).Select(Function(r) r("kanri_no").ToString()))
-                                                     f.Close()
-                                                 End Sub)
+                                                       handed.AddRange(f.Records.Rows.Cast(Of DataRow).Select(Function(r) r("kanri_no").ToString()))
+                                                       f.Close()
+                                                   End Sub)
             Tick(form, "D8-M")
             Click(form, "fncModify")
             Assert.Equal({"D8-M"}, handed)
@@ -105,7 +100,7 @@ Public Class Part002ActionTests
             Tick(form, "D8-R")
             Click(form, "fncModify")
             Assert.Equal("1", Value("SELECT del_kbn FROM T070DpcPlnTrxHer_3 WHERE kanri_no = :kanri", "D8-R"))
-            Assert.Contains("同一のお問い合わせ番号のデータが存在するので元に戻すことはできません。", driver.Messages)
+            Assert.Equal({"同一のお問い合わせ番号のデータが存在するので元に戻すことはできません。"}, driver.Messages)
             Context.Sql("UPDATE T070DpcPlnTrxHer_1 SET tsuiseki_no = '888800000002' WHERE kanri_no = 'D8-LIVE'")
             form.btnSearch.PerformClick()
             Tick(form, "D8-R")
@@ -120,10 +115,10 @@ Public Class Part002ActionTests
             Dim title As String = Nothing
             Dim templates As Integer = -1
             driver.OnDialog(Of H02P01V01.MainForm)(Sub(f)
-                                                     title = f.Text
-                                                     templates = f.Records.Rows.Count
-                                                     f.Close()
-                                                 End Sub)
+                                                       title = f.Text
+                                                       templates = f.Records.Rows.Count
+                                                       f.Close()
+                                                   End Sub)
             Click(form, "fncNewYuPack")
             Assert.Contains("入力方法 01", title)
             Assert.Equal(1, templates)
@@ -135,12 +130,12 @@ Public Class Part002ActionTests
         Using driver As New FormDriver, form = FormDriver.Open(New CustomerDataInquiryForm("2"))
             Dim opened As Boolean = False
             driver.OnDialog(Of H02P01V01.MainForm)(Sub(f)
-                                                     opened = True
-                                                     f.Close()
-                                                 End Sub)
+                                                       opened = True
+                                                       f.Close()
+                                                   End Sub)
             Click(form, "fncNewYuPack")
             Assert.False(opened)
-            Assert.Contains("出店者の連携情報が登録されていません。", driver.Messages)
+            Assert.Equal({"出店者の連携情報が登録されていません。"}, driver.Messages)
         End Using
     End Sub
 
@@ -149,10 +144,10 @@ Public Class Part002ActionTests
         AddShipment("D10-A", "複写 元一")
         Context.Sql("UPDATE T070DpcPlnTrxHer_1 SET tsuiseki_no = '777700000001' WHERE kanri_no = 'D10-A'")
         Using driver As New FormDriver, form = FormDriver.Open(New CustomerDataInquiryForm("0"))
-            driver.OnDialog(Of Sub420107M01P01V01_1)(Sub(d) Later(d, Sub()
-                                                                    d.cmbCopyCount.Value = "2"
-                                                                    d.btnCopy.PerformClick()
-                                                                End Sub))
+            driver.OnDialog(Of Sub420107M01P01V01_1)(Sub(d)
+                                                         d.cmbCopyCount.Value = "2"
+                                                         d.btnCopy.PerformClick()
+                                                     End Sub)
             Tick(form, "D10-A")
             Click(form, "fncCopy")
         End Using
@@ -166,10 +161,10 @@ Public Class Part002ActionTests
     Public Sub D11_MultiParcelReplacesTheShipmentWithNumberedParcels()
         AddShipment("D11-A", "複数 一")
         Using driver As New FormDriver, form = FormDriver.Open(New CustomerDataInquiryForm("0"))
-            driver.OnDialog(Of Sub420107M01P01V01_3)(Sub(d) Later(d, Sub()
-                                                                    d.cmbYusoKosu.SelectedValue = "3"
-                                                                    d.btnCreate.PerformClick()
-                                                                End Sub))
+            driver.OnDialog(Of Sub420107M01P01V01_3)(Sub(d)
+                                                         d.cmbYusoKosu.SelectedValue = "3"
+                                                         d.btnCreate.PerformClick()
+                                                     End Sub)
             Tick(form, "D11-A")
             Click(form, "fncChangeYusoKosu")
         End Using
@@ -190,7 +185,7 @@ Public Class Part002ActionTests
                     " VALUES ('0000000001', '01', '1', '12', 'C12', 'S12', 20000101, 99991231, '横浜支店', '2310000', '神奈川県横浜市中区', '横浜支店', '1', '0451112222')")
         Try
             Using driver As New FormDriver, form = FormDriver.Open(New CustomerDataInquiryForm("0"))
-                driver.OnDialog(Of Sub420107M01P01V01_2)(Sub(d) Later(d, Sub() d.btnUpdate.PerformClick()))
+                driver.OnDialog(Of Sub420107M01P01V01_2)(Sub(d) d.btnUpdate.PerformClick())
                 Tick(form, "D12-A")
                 Click(form, "fncChangeIraisaki")
             End Using
@@ -211,13 +206,13 @@ Public Class Part002ActionTests
             Using driver As New FormDriver, form = FormDriver.Open(New CustomerDataInquiryForm("0"))
                 Dim stayedOpen As Boolean
                 Dim shop As String = Nothing
-                driver.OnDialog(Of Sub420107M01P01V01_2)(Sub(d) Later(d, Sub()
-                                                                    shop = d.cmbLin_shop_cop_cd.Text
-                                                                    driver.Answer = DialogResult.No
-                                                                    d.btnUpdate.PerformClick()
-                                                                    stayedOpen = d.Visible AndAlso d.DialogResult = DialogResult.None
-                                                                    d.btnCancel.PerformClick()
-                                                                End Sub))
+                driver.OnDialog(Of Sub420107M01P01V01_2)(Sub(d)
+                                                             shop = d.cmbLin_shop_cop_cd.Text
+                                                             driver.Answer = DialogResult.No
+                                                             d.btnUpdate.PerformClick()
+                                                             stayedOpen = d.Visible AndAlso d.DialogResult = DialogResult.None
+                                                             d.btnCancel.PerformClick()
+                                                         End Sub)
                 Tick(form, "D25-A")
                 Click(form, "fncChangeIraisaki")
                 Assert.True(stayedOpen)
@@ -238,9 +233,9 @@ Public Class Part002ActionTests
         Using driver As New FormDriver, form = FormDriver.Open(New CustomerDataInquiryForm("0"))
             Dim handed As New List(Of String)
             driver.OnDialog(Of H02P01V02.Frm420107H02P01V02)(Sub(f)
-                                                                handed.AddRange(f.Records.Rows.Cast(Of DataRow).Select(Function(r) r("kanri_no").ToString()))
-                                                                f.Close()
-                                                            End Sub)
+                                                                 handed.AddRange(f.Records.Rows.Cast(Of DataRow).Select(Function(r) r("kanri_no").ToString()))
+                                                                 f.Close()
+                                                             End Sub)
             Tick(form, "D13-A")
             Tick(form, "D13-B")
             Click(form, "fncPackageUpdate")
@@ -257,9 +252,9 @@ Public Class Part002ActionTests
         Using driver As New FormDriver, form = FormDriver.Open(New CustomerDataInquiryForm("0"))
             Dim handed As New List(Of String)
             driver.OnDialog(Of H06P01V01.Frm420107H06P01V01)(Sub(f)
-                                                                handed.AddRange(f.Records.Rows.Cast(Of DataRow).Select(Function(r) r("kanri_no").ToString()))
-                                                                f.Close()
-                                                            End Sub)
+                                                                 handed.AddRange(f.Records.Rows.Cast(Of DataRow).Select(Function(r) r("kanri_no").ToString()))
+                                                                 f.Close()
+                                                             End Sub)
             Tick(form, "D14-A")
             Tick(form, "D14-B")
             Click(form, "fncSyuyakuSyori")
@@ -271,7 +266,7 @@ Public Class Part002ActionTests
     Public Sub D17_PrintGivesTrackingNumbersAndMarksThePrintedShipment()
         AddShipment("D17-A", "印刷 一")
         Using driver As New FormDriver, form = FormDriver.Open(New CustomerDataInquiryForm("0"))
-            driver.OnDialog(Of P01P01V02.Frm420107P01P01V02)(Sub(f) Later(f, Sub() f.Controls.OfType(Of Button)().First(Function(b) b.Text = "印刷").PerformClick()))
+            driver.OnDialog(Of P01P01V02.Frm420107P01P01V02)(Sub(f) f.Controls.OfType(Of Button)().First(Function(b) b.Text = "印刷").PerformClick())
             form.OkurijyoPrint.cmbOkurijyo.SelectedValue = "1100510"
             Tick(form, "D17-A")
             form.OkurijyoPrint.cmdOkurijyo.PerformClick()
@@ -280,6 +275,27 @@ Public Class Part002ActionTests
         Assert.Matches("^12345\d{7}$", Value("SELECT tsuiseki_no FROM T070DpcPlnTrxHer_1 WHERE kanri_no = :kanri", "D17-A"))
         Assert.NotEqual("", Value("SELECT okuriprint_ymd FROM T070DpcPlnTrxHer_3 WHERE kanri_no = :kanri", "D17-A"))
         Assert.Equal("0", Context.Sql("SELECT COUNT(*) FROM T070XclCtl").ToString())
+    End Sub
+
+    <Fact>
+    Public Sub D17_PrintOfPartOfAMultiParcelGroupIsRefused()
+        AddShipment("D17-G1", "個口 一")
+        AddShipment("D17-G2", "個口 二")
+        Context.Sql("UPDATE T070DpcPlnTrxHer_2 SET yuso_kosu_syuyaku_no = 'G17', yuso_kosu = 2 WHERE kanri_no IN ('D17-G1', 'D17-G2')")
+        Using driver As New FormDriver, form = FormDriver.Open(New CustomerDataInquiryForm("0"))
+            Dim previews As Integer = 0
+            driver.OnDialog(Of P01P01V02.Frm420107P01P01V02)(Sub(f)
+                                                                previews += 1
+                                                                f.Close()
+                                                            End Sub)
+            form.OkurijyoPrint.cmbOkurijyo.SelectedValue = "1100510"
+            Tick(form, "D17-G1")
+            form.OkurijyoPrint.cmdOkurijyo.PerformClick()
+            Assert.Equal({"宛先ラベル発行または集荷依頼票発行を開始します。よろしいですか？"}, driver.Messages)
+            Assert.Equal(0, previews)
+            Assert.Equal(Shown(form).IndexOf("D17-G2") + 1, form.frgGrid.Row)
+        End Using
+        Assert.Equal("", Value("SELECT tsuiseki_no FROM T070DpcPlnTrxHer_1 WHERE kanri_no = :kanri", "D17-G1"))
     End Sub
 
     <Fact>
@@ -309,16 +325,14 @@ Public Class Part002ActionTests
         Using driver As New FormDriver, form = FormDriver.Open(New CustomerDataInquiryForm("0"))
             Dim previews As Integer = 0
             driver.OnDialog(Of P01P01V02.Frm420107P01P01V02)(Sub(f)
-                                                                previews += 1
-                                                                f.Close()
-                                                            End Sub)
+                                                                 previews += 1
+                                                                 f.Close()
+                                                             End Sub)
             form.OkurijyoPrint.cmbOkurijyo.SelectedValue = "1100510"
             form.OkurijyoPrint.cmdOkurijyo.PerformClick()
-            Assert.Equal(1, driver.Messages.Count)
             form.OkurijyoPrint.cmbOkurijyo.SelectedValue = ""
             Tick(form, "D17-N")
             form.OkurijyoPrint.cmdOkurijyo.PerformClick()
-            Assert.Equal(2, driver.Messages.Count)
             Assert.Equal({"印刷対象データがありません。", "送り状種類がありません。"}, driver.Messages)
             Assert.Equal(0, previews)
         End Using
@@ -361,7 +375,7 @@ Public Class Part002ActionTests
             Using driver As New FormDriver, form = FormDriver.Open(New CustomerDataInquiryForm("0"))
                 form.SakiDataRecv()
                 Assert.True(CenterServiceAction.SyukaDataRcvCnt >= 1)
-                Assert.Contains("出荷先データを受信しました。", driver.Messages)
+                Assert.Equal({"出荷先データの送受信を開始します。よろしいですか？", "出荷先データを受信しました。"}, driver.Messages)
             End Using
             Assert.Equal("受信 一", Context.Sql("SELECT todoke_kokyaku1_nm FROM T070DpcPlnTrxHer_1 WHERE com_member_id = '0000000001' AND kanri_no = 'D19-A'"))
             Assert.Equal("0000000007", Context.Sql("SELECT moto_commember_id FROM T070DpcPlnTrxHer_1 WHERE com_member_id = '0000000001' AND kanri_no = 'D19-A'"))
@@ -378,14 +392,14 @@ Public Class Part002ActionTests
     Public Sub D26_MultiParcelDialogNeedsADate()
         AddShipment("D26-A", "複数 二")
         Using driver As New FormDriver, form = FormDriver.Open(New CustomerDataInquiryForm("0"))
-            driver.OnDialog(Of Sub420107M01P01V01_3)(Sub(d) Later(d, Sub()
-                                                                    d.txtHAISOYOTEIDD_YMD.Text = ""
-                                                                    d.btnCreate.PerformClick()
-                                                                    d.btnCancel.PerformClick()
-                                                                End Sub))
+            driver.OnDialog(Of Sub420107M01P01V01_3)(Sub(d)
+                                                         d.txtHAISOYOTEIDD_YMD.Text = ""
+                                                         d.btnCreate.PerformClick()
+                                                         d.btnCancel.PerformClick()
+                                                     End Sub)
             Tick(form, "D26-A")
             Click(form, "fncChangeYusoKosu")
-            Assert.Contains("発送予定日時を入力してください。", driver.Messages)
+            Assert.Equal({"発送予定日時を入力してください。"}, driver.Messages)
         End Using
         Assert.Equal("0", Value("SELECT del_kbn FROM T070DpcPlnTrxHer_3 WHERE kanri_no = :kanri", "D26-A"))
     End Sub
