@@ -263,6 +263,61 @@ Public Class Part002ActionTests
     End Sub
 
     <Fact>
+    Public Sub D15_FileImportThroughPart001ShowsTheImportedShipment()
+        For Each table As String In {"T070DpcPlnTrxHer_2", "T070DpcPlnTrxHer_3", "T070DpcPlnTrxBDw"}
+            Context.Sql("DELETE FROM " & table & " WHERE kanri_no IN (SELECT kanri_no FROM T070DpcPlnTrxHer_1 WHERE okyakusama_kanri_no LIKE 'S1%')")
+        Next
+        Context.Sql("DELETE FROM T070DpcPlnTrxHer_1 WHERE okyakusama_kanri_no LIKE 'S1%'")
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "p002_" & Guid.NewGuid().ToString("N") & ".csv")
+        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "data", "p001_shipments.csv"), file)
+        Try
+            Using driver As New FormDriver, form = FormDriver.Open(New CustomerDataInquiryForm("0"))
+                Dim mode As Integer = -1
+                driver.OnDialog(Of Z01T01V02.DataImportExportForm)(Sub(f)
+                                                                      mode = f.StartMode
+                                                                      driver.OnDialog(Of Z01T01V02.ImportResultForm)(Sub(r) r.Close())
+                                                                      f.cmbFilter.SelectedIndex = f.cmbFilter.FindStringExact("発送予定CSV")
+                                                                      f.txtPath.Text = file
+                                                                      FormDriver.Invoke(f, "btnOk_Click", f.btnOk, EventArgs.Empty)
+                                                                      If Not f.IsDisposed Then f.Close()
+                                                                  End Sub)
+                Click(form, "fncFileInput")
+                Assert.Equal(0, mode)
+                Assert.Contains(Context.Sql("SELECT kanri_no FROM T070DpcPlnTrxHer_1 WHERE okyakusama_kanri_no = 'S101'").ToString(), Shown(form))
+            End Using
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub D16_FileExportThroughPart001WritesTheSelectedShipment()
+        AddShipment("D16-A", "出力 一")
+        AddShipment("D16-B", "出力 二")
+        ' part 001 exports in branch mode (2) only the branch-linked shipments
+        Context.Sql("UPDATE T070DpcPlnTrxHer_2 SET syuka_renkei_kbn = '1' WHERE kanri_no IN ('D16-A', 'D16-B')")
+        Dim file As String = Part001ExportTests.TempPath(".csv")
+        Using driver As New FormDriver, form = FormDriver.Open(New CustomerDataInquiryForm("2"))
+            Dim mode As Integer = -1
+            driver.OnDialog(Of Z01T01V02.DataImportExportForm)(Sub(f)
+                                                                  mode = f.StartMode
+                                                                  f.cmbFilter.SelectedIndex = f.cmbFilter.FindStringExact("発送予定CSV出力")
+                                                                  f.txtPath.Text = file
+                                                                  FormDriver.Invoke(f, "btnOk_Click", f.btnOk, EventArgs.Empty)
+                                                                  If Not f.IsDisposed Then f.Close()
+                                                              End Sub)
+            Tick(form, "D16-A")
+            Click(form, "fncFileOutput")
+            Assert.Equal(2, mode)
+            Assert.True(IO.File.Exists(file.Replace("\", "/")), String.Join(" / ", driver.Messages))
+        End Using
+        Dim text As String = IO.File.ReadAllText(file.Replace("\", "/"), System.Text.Encoding.GetEncoding("Shift_JIS"))
+        IO.File.Delete(file.Replace("\", "/"))
+        Assert.Contains("出力 一", text)
+        Assert.DoesNotContain("出力 二", text)
+    End Sub
+
+    <Fact>
     Public Sub D17_PrintGivesTrackingNumbersAndMarksThePrintedShipment()
         AddShipment("D17-A", "印刷 一")
         Using driver As New FormDriver, form = FormDriver.Open(New CustomerDataInquiryForm("0"))

@@ -185,7 +185,7 @@ Partial Public Class CustomerDataInquiryForm
         SearchJisBridge.ShrJIS_EndZip()
 
         'フォーム起動
-        Dim form As New Z01T01V02.Frm420107Z01T01V02_F01("1", "1", "420107M01P01V01")
+        Dim form As New Z01T01V02.DataImportExportForm("1", "1", "420107M01P01V01")
         form.StartMode = Me.m_startMode
         form.ShowDialog()
 
@@ -230,7 +230,7 @@ Partial Public Class CustomerDataInquiryForm
             SearchJisBridge.ShrJIS_FinJis()
             SearchJisBridge.ShrJIS_EndZip()
             'フォーム起動
-            Dim form As New Z01T01V02.Frm420107Z01T01V02_F01("2", "1", "420107M01P01V01")
+            Dim form As New Z01T01V02.DataImportExportForm("2", "1", "420107M01P01V01")
             form.StartMode = Me.m_startMode
             form.ShowDialog()
             If SearchJisBridge.ShrJIS_InitZip() = -1 Then

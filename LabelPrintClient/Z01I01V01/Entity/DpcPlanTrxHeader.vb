@@ -37,22 +37,22 @@ Namespace Z01I01V01.Entity
                             If(String.IsNullOrEmpty(order), String.Empty, " ORDER BY " & order))
         End Function
 
-        ''' <summary>T070DpcPlnTrxHer_1 の列と primary_key。where は " AND ..." で三つの表のどの列でも書ける</summary>
+        ''' <summary>T070DpcPlnTrxHer_1 の列と primary_key。where は " AND ..." で三つの表のどの列でも書ける (T070DpcPlnTrxHer の同名の関数と違い、3 つ目は並び順)</summary>
         ''' <param name="argReserved1">呼び出し元は空文字を渡す (使わない)</param>
         ''' <param name="argReserved2">呼び出し元は空文字を渡す (使わない)</param>
-        Public Shared Function GetT070DpcPlnTrxHerData1(ByVal dba As DataAccess, ByVal where As String, ByVal order As String,
+        Public Shared Shadows Function GetT070DpcPlnTrxHerData1(ByVal dba As DataAccess, ByVal where As String, ByVal order As String,
                                                         Optional ByVal argReserved1 As String = "", Optional ByVal argReserved2 As String = "") As DataTable
             Return GetData("T070DpcPlnTrxHer_1", dba, where, order)
         End Function
 
         ''' <summary>T070DpcPlnTrxHer_2 の列と primary_key</summary>
-        Public Shared Function GetT070DpcPlnTrxHerData2(ByVal dba As DataAccess, ByVal where As String, ByVal order As String,
+        Public Shared Shadows Function GetT070DpcPlnTrxHerData2(ByVal dba As DataAccess, ByVal where As String, ByVal order As String,
                                                         Optional ByVal argReserved1 As String = "", Optional ByVal argReserved2 As String = "") As DataTable
             Return GetData("T070DpcPlnTrxHer_2", dba, where, order)
         End Function
 
         ''' <summary>T070DpcPlnTrxHer_3 の列と primary_key</summary>
-        Public Shared Function GetT070DpcPlnTrxHerData3(ByVal dba As DataAccess, ByVal where As String, ByVal order As String,
+        Public Shared Shadows Function GetT070DpcPlnTrxHerData3(ByVal dba As DataAccess, ByVal where As String, ByVal order As String,
                                                         Optional ByVal argReserved1 As String = "", Optional ByVal argReserved2 As String = "") As DataTable
             Return GetData("T070DpcPlnTrxHer_3", dba, where, order)
         End Function
