@@ -109,6 +109,25 @@ Public Class UserGroupTests
     End Sub
 
     <Fact>
+    Public Sub AUserSaveThatFailsPartWayLeavesNoRows()
+        Using driver As New FormDriver, form = FormDriver.Open(New UserGroupForm())
+            Dim nextId = (CLng(Context.Sql("select numbering_no from T070Numbering where com_pc_id = '01' and numbering_kbn = '004'")) + 1).ToString()
+            Context.Sql("alter table T070PodStg add constraint refuse_next check (login_user_id <> '" & nextId & "')")
+            Try
+                form.btnInsert.PerformClick()
+                form.txtLoginUserNM.Text = "途中で失敗"
+                form.ForMotCodeCombo.SelectedValue = "000001"
+                form.btnLogin.PerformClick()
+            Finally
+                Context.Sql("alter table T070PodStg drop constraint refuse_next")
+            End Try
+            Assert.Equal({"処理中にエラーが発生しました。"}, driver.Messages)
+            Assert.Equal(0L, CLng(Context.Sql("select count(*) from T070UsrLinMst where login_user_id = :id", "id", nextId)))
+            Assert.Equal(0L, CLng(Context.Sql("select count(*) from T070MemberLinDic where login_user_id = :id", "id", nextId)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DeletingAUserMarksItDeleted()
         Using driver As New FormDriver
             AddUser("81", "削除するユーザー")
