@@ -19,13 +19,17 @@ Public Class Part001ExportTests
 
     ''' <summary>Puts the keys in the work table under the program id, exports through the screen with the filter, returns the file path.</summary>
     Private Shared Function Export(ByVal dataPtn As String, ByVal filter As String, ByVal ext As String, ParamArray keys() As String) As String
+        Return Export(0, dataPtn, filter, ext, keys)
+    End Function
+
+    Private Shared Function Export(ByVal startMode As Integer, ByVal dataPtn As String, ByVal filter As String, ByVal ext As String, ByVal keys() As String) As String
         Dim program As String = "P001X" & dataPtn
         Context.Sql("delete from T070WrkTblFwdDat where process_id = :p", "p", program)
         For i As Integer = 0 To keys.Length - 1
             Context.Sql("insert into T070WrkTblFwdDat (process_id, sort_seq, value01) values (:p, CAST(:s AS integer), :v)", "p", program, "s", i, "v", keys(i))
         Next
         Dim file As String = TempPath(ext)
-        Using driver As New FormDriver, form = FormDriver.Open(New DataImportExportForm("2", dataPtn, program))
+        Using driver As New FormDriver, form = FormDriver.Open(New DataImportExportForm("2", dataPtn, program) With {.StartMode = startMode})
             form.cmbFilter.SelectedIndex = form.cmbFilter.FindStringExact(filter)
             form.txtPath.Text = file
             FormDriver.Invoke(form, "btnOk_Click", form.btnOk, EventArgs.Empty)
@@ -85,6 +89,36 @@ Public Class Part001ExportTests
             Dim rows = Enumerable.Range(0, 3).Select(Function(r) String.Join("|", sheet.GetRow(r).Cells.Select(Function(c) c.ToString()))).ToArray()
             Assert.Equal({"商品コード|商品名|単価", "P001P2|みかん|80", "P001P1|りんご|150"}, rows)
         End Using
+        IO.File.Delete(file)
+    End Sub
+
+    ''' <summary>
+    ''' Start mode 1 (set by part 002 on the screen, job X6) exports the printed shipments this member sent to a linked member,
+    ''' with the receiver's name looked up from the receiver's columns.
+    ''' </summary>
+    <Fact>
+    Public Sub ReceiverModeExportsSentShipmentsWithReceiverName()
+        Context.Sql("delete from T070MemberDic where com_member_id = '0000000901'")
+        Context.Sql("delete from T070MemberHndlngPlcLnkageDic where com_member_id = '0000000901'")
+        Context.Sql("insert into T070MemberDic (com_member_id, com_pc_id, com_member_nm, apl_stt_ymd, apl_tmt_ymd) values ('0000000901', '01', '相手先会員', 20000101, 99991231)")
+        Context.Sql("insert into T070MemberHndlngPlcLnkageDic (com_member_id, com_pc_id, login_user_id, syu_com_member_id, syu_com_pc_id, syu_login_user_id, apl_stt_ymd, apl_tmt_ymd, scrlstdspordnum) " &
+                    "values ('0000000901', '01', '1', '0000000001', '01', '1', 20000101, 99991231, 1)")
+        AddShipment("P001K9", "O-9", "鈴木", "なし", 1)
+        AddShipment("P001K8", "O-8", "未送信", "なし", 1)
+        Context.Sql("update T070DpcPlnTrxHer_1 set moto_commember_id = '0000000001', moto_pc_id = '01', moto_login_user_id = '1' where kanri_no in ('P001K9', 'P001K8')")
+        Context.Sql("update T070DpcPlnTrxHer_2 set saki_com_member_id = '0000000901', saki_com_pc_id = '01', saki_login_user_id = '1' where kanri_no = 'P001K9'")
+        Context.Sql("update T070DpcPlnTrxHer_3 set saki_renkeisoshin_ymd = now() where kanri_no = 'P001K9'")
+        Dim file = Export(1, "2", "発送履歴CSV出力", ".csv", {"P001K9", "P001K8"})
+        Assert.Equal("""お客様管理番号"",""お届け先名1"",""出荷先""" & vbCrLf & """O-9"",""鈴木"",""相手先会員""" & vbCrLf, IO.File.ReadAllText(file))
+        IO.File.Delete(file)
+    End Sub
+
+    <Fact>
+    Public Sub ArticlesAsTsvWithoutTrailingSeparatorInHeader()
+        Context.Sql("delete from T070AtcMst where kiji_cd = 'P001A1'")
+        Context.Sql("insert into T070AtcMst (com_member_id, com_pc_id, login_group_id, login_user_id, kiji_cd, kiji_nm, del_kbn) values ('0000000001', '01', ' ', '1', 'P001A1', '割れ物注意', '0')")
+        Dim file = Export("5", "記事TSV出力", ".csv", "P001A1")
+        Assert.Equal("記事コード" & vbTab & "記事名" & vbCrLf & "P001A1" & vbTab & "割れ物注意" & vbCrLf, IO.File.ReadAllText(file))
         IO.File.Delete(file)
     End Sub
 

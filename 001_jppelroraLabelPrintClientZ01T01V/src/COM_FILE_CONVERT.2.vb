@@ -706,8 +706,9 @@ Partial Public Class COM_FILE_CONVERT
             resultForm = New ImportResultForm(m_argFilter, resultParams)
             resultForm.ShowDialog()
             ' ShowDialog blocks, so the owner form closes only after the summary dialog is
-            ' dismissed.
-            m_Form_Status.m_OwnerForm.Close()
+            ' dismissed. The close is posted: while the waiting dialog is still modal the owner
+            ' is disabled, and Mono ignores a close of a disabled form.
+            m_Form_Status.m_OwnerForm.BeginInvoke(New MethodInvoker(AddressOf m_Form_Status.m_OwnerForm.Close))
         End If
     End Sub
 

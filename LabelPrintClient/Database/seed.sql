@@ -287,9 +287,11 @@ from (values
   ('届け先グループCSV出力', '2', '6', '', '1', '0', null, '3', '1', '3')
 ) v(n, io, p, f, df, h, sh, k, q, cs);
 insert into t070mststginpoupbdw (com_member_id, com_pc_id, data_nm, io_kbn, data_type, data_ptn, renban, order_no,
-  field_nm, field_janm, item_pos, item_len, field_type, field_size_sys, field_size_deci, check_not_null, check_repeat,
-  trim_kbn, def_value, check_s, column_row_no, column_split_no)
-select '0000000001', '01', f, io, '1', p, pos, pos, n, j, pos, len, ty, len, 0, nn, nn, '1', null, null, 1, 1
+  field_nm, field_janm, table_nm, item_pos, item_len, field_type, field_size_sys, field_size_deci, check_not_null,
+  check_repeat, trim_kbn, def_value, check_s, column_row_no, column_split_no)
+select '0000000001', '01', f, io, '1', p, pos, pos, n, j,
+  (array['出荷予定トラン', '出荷予定トラン', 'T070CliMst', 'T070PdtMst', 'T070AtcMst', 'T070GrpDlivryPlcMst'])[p::int],
+  pos, len, ty, len, 0, nn, nn, '1', null, null, 1, 1
 from (values
   ('商品Excel', '1', '4', 1, 'shohin_cd', '商品コード', 20, '1', '1'),
   ('商品Excel', '1', '4', 2, 'shohin_nm', '商品名', 50, '1', '1'),
@@ -300,6 +302,7 @@ from (values
   ('発送予定CSV出力', '2', '1', 4, 'shohin_suryo#1', '数量1', 5, '2', '0'),
   ('発送履歴CSV出力', '2', '2', 1, 'okyakusama_kanri_no', 'お客様管理番号', 20, '1', '0'),
   ('発送履歴CSV出力', '2', '2', 2, 'todoke_kokyaku1_nm', 'お届け先名1', 40, '1', '0'),
+  ('発送履歴CSV出力', '2', '2', 3, 'saki_login_user_nm', '出荷先', 40, '1', '0'),
   ('顧客固定長出力', '2', '3', 1, 'kokyaku_key_cd', '顧客コード', 10, '1', '0'),
   ('顧客固定長出力', '2', '3', 2, 'kokyaku1_nm', '顧客名1', 20, '1', '0'),
   ('顧客固定長出力', '2', '3', 3, 'kokyaku_tel', '電話番号', 13, '1', '0'),
