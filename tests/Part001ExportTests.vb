@@ -13,7 +13,7 @@ Public Class Part001ExportTests
     End Sub
 
     ''' <summary>A path in the temp folder written with backslashes, as the screen checks its folder part.</summary>
-    Private Shared Function TempPath(ByVal ext As String) As String
+    Friend Shared Function TempPath(ByVal ext As String) As String
         Return (Path.GetTempPath() & "p001_" & Guid.NewGuid().ToString("N") & ext).Replace("/", "\")
     End Function
 
@@ -99,13 +99,13 @@ Public Class Part001ExportTests
     <Fact>
     Public Sub ReceiverModeExportsSentShipmentsWithReceiverName()
         Dim unlink = Sub()
-                         Context.Sql("delete from T070MemberDic where com_member_id = '0000000901'")
-                         Context.Sql("delete from T070MemberHndlngPlcLnkageDic where com_member_id = '0000000901'")
+                         Context.Sql("delete from T070MemberLinDic where com_member_id = '0000000901'")
+                         Context.Sql("delete from T070MemberHndlngPlcLnkageDic where syu_com_member_id = '0000000901'")
                      End Sub
         unlink()
-        Context.Sql("insert into T070MemberDic (com_member_id, com_pc_id, com_member_nm, apl_stt_ymd, apl_tmt_ymd) values ('0000000901', '01', '相手先会員', 20000101, 99991231)")
+        Context.Sql("insert into T070MemberLinDic (com_member_id, com_pc_id, login_user_id, apl_stt_ymd, apl_tmt_ymd, login_user_nm) values ('0000000901', '01', '1', 20000101, 99991231, '相手先ユーザー')")
         Context.Sql("insert into T070MemberHndlngPlcLnkageDic (com_member_id, com_pc_id, login_user_id, syu_com_member_id, syu_com_pc_id, syu_login_user_id, apl_stt_ymd, apl_tmt_ymd, scrlstdspordnum) " &
-                    "values ('0000000901', '01', '1', '0000000001', '01', '1', 20000101, 99991231, 1)")
+                    "values ('0000000001', '01', '1', '0000000901', '01', '1', 20000101, 99991231, 1)")
         AddShipment("P001K9", "O-9", "鈴木", "なし", 1)
         AddShipment("P001K8", "O-8", "未送信", "なし", 1)
         Context.Sql("update T070DpcPlnTrxHer_1 set moto_commember_id = '0000000001', moto_pc_id = '01', moto_login_user_id = '1' where kanri_no in ('P001K9', 'P001K8')")
@@ -113,7 +113,7 @@ Public Class Part001ExportTests
         Context.Sql("update T070DpcPlnTrxHer_3 set saki_renkeisoshin_ymd = now() where kanri_no = 'P001K9'")
         Dim file = Export(1, "2", "発送履歴CSV出力", ".csv", {"P001K9", "P001K8"})
         unlink()
-        Assert.Equal("""お客様管理番号"",""お届け先名1"",""出荷先""" & vbCrLf & """O-9"",""鈴木"",""相手先会員""" & vbCrLf, IO.File.ReadAllText(file))
+        Assert.Equal("""お客様管理番号"",""お届け先名1"",""出荷先""" & vbCrLf & """O-9"",""鈴木"",""相手先ユーザー""" & vbCrLf, IO.File.ReadAllText(file))
         IO.File.Delete(file)
     End Sub
 

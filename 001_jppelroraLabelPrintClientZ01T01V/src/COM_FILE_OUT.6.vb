@@ -415,10 +415,10 @@ Partial Public Class COM_FILE_OUT
 
             '相手先会員情報を取得する
             If motoMemberItem.Rows.Count > 0 Then
-                ' Lookup key is the sender's member, PC and user, trimmed and joined by commas as in
-                ' VALUE_MEMBER, with nulls as empty, e.g. "M1,P1,U1". The receiver lookup below uses
-                ' the receiver's three.
-                Dim moto_commemberID As String = Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer.Item("moto_commember_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer.Item("moto_pc_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer.Item("moto_login_user_id"), String.Empty).Trim()
+                ' Lookup key is six trimmed fields joined by commas, with nulls as empty. For
+                ' example, "M1,P1,U1,,," is used when there are no receiver values. The receiver
+                ' lookup below uses the same key.
+                Dim moto_commemberID As String = Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer.Item("moto_commember_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer.Item("moto_pc_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer.Item("moto_login_user_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer_2.Item("saki_com_member_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer_2.Item("saki_com_pc_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer_2.Item("saki_login_user_id"), String.Empty).Trim()
 
                 ' Only the first matching member is used.
                 Dim MotoMemberDataList() As DataRow = motoMemberItem.Select("VALUE_MEMBER = '" & moto_commemberID & "'")
@@ -430,7 +430,7 @@ Partial Public Class COM_FILE_OUT
             End If
 
             If sakiMemberItem.Rows.Count > 0 Then
-                Dim saki_commemberID As String = Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer_2.Item("saki_com_member_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer_2.Item("saki_com_pc_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer_2.Item("saki_login_user_id"), String.Empty).Trim()
+                Dim saki_commemberID As String = Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer.Item("moto_commember_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer.Item("moto_pc_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer.Item("moto_login_user_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer_2.Item("saki_com_member_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer_2.Item("saki_com_pc_id"), String.Empty).Trim() & "," & Core.ReplaceNullValueAsString(row_T070DpcPlnTrxHer_2.Item("saki_login_user_id"), String.Empty).Trim()
                 Dim SakiMemberDataList() As DataRow = sakiMemberItem.Select("VALUE_MEMBER = '" & saki_commemberID & "'")
                 If SakiMemberDataList.Length > 0 Then
                     For i As Integer = syncStart To dtT070DpcPlnTrxHer_2_Sync.Rows.Count - 1
