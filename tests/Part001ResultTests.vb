@@ -51,4 +51,19 @@ Public Class Part001ResultTests
         Assert.Contains("このレコードは取り込めませんでした。", text)
     End Sub
 
+
+    <Fact>
+    Public Sub ShipmentWithoutNameIsListedOnTheShipmentErrorList()
+        Context.Login()
+        Context.Sql("delete from T070DpcPlnTrxHer_1 where okyakusama_kanri_no like 'R1%'")
+        Dim counts As String = Nothing
+        Dim text = ImportAndPreview("1", "発送予定CSV", counts, "x",
+                                    """R101"",""20261220"",""100-0001"",""東京都千代田区千代田1-1"",""山田太郎"",""03-1111-2222"",""本"",""1"",""P"",""M901"",""100"",""500""",
+                                    """R102"",""20261220"",""100-0001"",""東京都千代田区千代田1-1"","""",""03-1111-2222"",""本"",""1"",""P"",""M901"",""100"",""500""")
+        Assert.Equal("2 1 1 1", counts)
+        Assert.Contains("発送予定 エラーリスト", text)
+        Assert.Contains("R102", text)
+        Assert.Contains("必須項目未入力", text)
+    End Sub
+
 End Class
