@@ -269,4 +269,21 @@ Public Class Part001ImportTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub LastFilterAndPathAreRemembered()
+        Dim folder As String = IO.Path.Combine(Application.StartupPath, "Configuration")
+        Dim created As Boolean = Not Directory.Exists(folder)
+        Directory.CreateDirectory(folder)
+        Try
+            Dim used As String = Nothing
+            ImportFile("4", "商品固定長", "p001_products_fixed.txt", Sub(f) used = f.txtPath.Text)
+            Using driver As New FormDriver, form = FormDriver.Open(New DataImportExportForm("1", "4", "420107Z01T01V02"))
+                Assert.Equal("商品固定長", form.cmbFilter.Text)
+                Assert.Equal(used, form.txtPath.Text)
+            End Using
+        Finally
+            If created Then Directory.Delete(folder, True)
+        End Try
+    End Sub
+
 End Class
