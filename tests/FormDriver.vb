@@ -1,4 +1,4 @@
-Imports jp.pelrora.LabelPrintClient.Z01I01V01.Configuration
+﻿Imports jp.pelrora.LabelPrintClient.Z01I01V01.Configuration
 Imports Xunit
 
 ''' <summary>
@@ -77,6 +77,10 @@ Public Class FormDriver
     Public Sub Dispose() Implements IDisposable.Dispose
         m_Timer.Stop()
         m_Timer.Dispose()
+        ' the fonts of closed forms are deleted now, while nothing draws: libgdiplus can corrupt its heap when the
+        ' finalizer thread deletes a font during a drawing
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
         If m_Failure IsNot Nothing Then Throw New Exception("dialog handler failed", m_Failure)
     End Sub
 
