@@ -66,4 +66,17 @@ Public Class Part001ResultTests
         Assert.Contains("必須項目未入力", text)
     End Sub
 
+    <Fact>
+    Public Sub CustomerErrorListNamesEachReason()
+        Context.Login()
+        Context.Sql("delete from t070climst where kokyaku_key_cd like 'C001R%'")
+        Dim counts As String = Nothing
+        Dim text = ImportAndPreview("3", "顧客CSV", counts, "code,name,zip,adr,tel", "C001R1,A,100-0001,B,03-1111-2222",
+                                    "C001R2,,100-0001,B,03-1111-2222", "C001R1,C,100-0001,B,03-1111-2222")
+        Assert.StartsWith("3 1 2", counts)
+        Assert.Contains("必須項目未入力", text)
+        Assert.Contains("既に登録済み", text)
+        Assert.DoesNotContain("桁数超過", text)
+    End Sub
+
 End Class

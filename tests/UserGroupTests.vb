@@ -197,6 +197,30 @@ Public Class UserGroupTests
     End Sub
 
     <Fact>
+    Public Sub SellerCustomerIsPickedFromTheSelectedUsersCustomers()
+        Using driver As New FormDriver
+            AddUser("87", "出店者")
+            For Each user In {"1", "87"}
+                Context.Sql("insert into T070CliMst (com_member_id, com_pc_id, login_group_id, login_user_id, kokyaku_key_cd, kokyaku_goirai_sbt, kokyaku1_nm, del_kbn) " &
+                            "values ('0000000001', '01', ' ', :usr, :cd, '1', '店', '0')", "usr", user, "cd", "S" & user)
+            Next
+            Using form = FormDriver.Open(New UserGroupForm())
+                form.cmbLoginUserNM.SelectedValue = "87"
+                driver.OnDialog(Of jp.pelrora.LabelPrintClient.Z01I01V01.SubCliMstForm)(Sub(f) f.AcceptButton.PerformClick())
+                driver.OnDialog(Of FrmConvenience)(Sub(f)
+                                                      f.chkGoiraidoituKbn.Checked = True
+                                                      f.chkBranchShopKbn.Checked = True
+                                                      f.btnGoirai_kokyaku.PerformClick()
+                                                      f.btnConvOk.PerformClick()
+                                                      f.Close()
+                                                  End Sub)
+                form.btnConvenience.PerformClick()
+            End Using
+            Assert.Equal("S87", Context.Sql("select branch_kokyaku_key_cd from T070UsrLinMst where login_user_id = '87'"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub GoodsDataTaxSettingsAreSaved()
         Using driver As New FormDriver, form = FormDriver.Open(New UserGroupForm())
             form.cmbLoginUserNM.SelectedValue = "1"

@@ -30,11 +30,19 @@ Namespace Z01I01V01
             AcceptButton = ok
             CancelButton = cancel
             AddHandler m_List.CellDoubleClick, Sub(sender, e) If e.RowIndex >= 0 Then DialogResult = DialogResult.OK
+            m_ProjectId = projectId
+        End Sub
+
+        Private ReadOnly m_ProjectId As String
+
+        ''' <summary>一覧は表示するときに読む (呼び出し側が BranchFlg などを設定した後)</summary>
+        Protected Overrides Sub OnLoad(ByVal e As EventArgs)
             If BranchFlg Then
-                m_List.DataSource = T070CliMst.GetKokyakuList(Login_User, Login_Group, projectId)
+                m_List.DataSource = T070CliMst.GetKokyakuList(Login_User, Login_Group, m_ProjectId)
             Else
-                m_List.DataSource = T070CliMst.GetKokyakuList(SystemContext.LoginUserID, SystemContext.LoginGroupID, projectId)
+                m_List.DataSource = T070CliMst.GetKokyakuList(SystemContext.LoginUserID, SystemContext.LoginGroupID, m_ProjectId)
             End If
+            MyBase.OnLoad(e)
         End Sub
 
         ''' <summary>一覧を表示し、OK なら選んだ顧客を row に入れる</summary>
