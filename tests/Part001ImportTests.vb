@@ -105,9 +105,9 @@ Public Class Part001ImportTests
         DeleteShipments("H2")
         Dim counts = ImportFile("2", "発送履歴TSV", "p001_history.tsv")
         Assert.Equal("佐藤一郎|1", Shipment("todoke_kokyaku1_nm || '|' || yubin_sbt", "H201"))
-        ' postal fare from the weight (30 g: the 50 g step)
+        ' postal fare from the weight (ゆうメール 30 g: the 150 g step)
         Assert.True(CDec(Shipment("h3.unchin_amn", "H201")) > 0)
-        Assert.Equal(50D, CDec(Shipment("h2.shikii_jyuryo", "H201")))
+        Assert.Equal(150D, CDec(Shipment("h2.shikii_jyuryo", "H201")))
         Assert.Equal("01", Errors(counts, 2).Split(","c)(0))
         Assert.Null(Shipment("kanri_no", "H202"))
     End Sub

@@ -110,18 +110,20 @@ Public Class Part002ActionTests
     End Sub
 
     <Fact>
-    Public Sub D9_NewYuPackOpensTheInputScreenWithTheEntryTypeTemplate()
+    Public Sub D9_NewYuPackAndYubinOpenTheInputScreenWithTheirEntryTypeTemplates()
         Using driver As New FormDriver, form = FormDriver.Open(New CustomerDataInquiryForm("0"))
-            Dim title As String = Nothing
-            Dim templates As Integer = -1
-            driver.OnDialog(Of H02P01V01.MainForm)(Sub(f)
-                                                       title = f.Text
-                                                       templates = f.Records.Rows.Count
-                                                       f.Close()
-                                                   End Sub)
-            Click(form, "fncNewYuPack")
-            Assert.Contains("入力方法 01", title)
-            Assert.Equal(1, templates)
+            For Each pair In {Tuple.Create("fncNewYuPack", "入力方法 01"), Tuple.Create("fncNewYubin", "入力方法 02")}
+                Dim title As String = Nothing
+                Dim templates As Integer = -1
+                driver.OnDialog(Of H02P01V01.MainForm)(Sub(f)
+                                                           title = f.Text
+                                                           templates = f.Records.Rows.Count
+                                                           f.Close()
+                                                       End Sub)
+                Click(form, pair.Item1)
+                Assert.Contains(pair.Item2, title)
+                Assert.Equal(1, templates)
+            Next
         End Using
     End Sub
 
@@ -333,24 +335,20 @@ Public Class Part002ActionTests
     End Sub
 
     <Fact>
-    Public Sub D17_PrintOfPartOfAMultiParcelGroupIsRefused()
+    Public Sub D17_PrintOfPartOfAMultiParcelGroupPrintsTheWholeGroup()
         AddShipment("D17-G1", "個口 一")
         AddShipment("D17-G2", "個口 二")
         Context.Sql("UPDATE T070DpcPlnTrxHer_2 SET yuso_kosu_syuyaku_no = 'G17', yuso_kosu = 2 WHERE kanri_no IN ('D17-G1', 'D17-G2')")
         Using driver As New FormDriver, form = FormDriver.Open(New CustomerDataInquiryForm("0"))
-            Dim previews As Integer = 0
-            driver.OnDialog(Of P01P01V02.Frm420107P01P01V02)(Sub(f)
-                                                                previews += 1
-                                                                f.Close()
-                                                            End Sub)
+            driver.OnDialog(Of P01P01V02.Frm420107P01P01V02)(Sub(f) f.Controls.OfType(Of Button)().First(Function(b) b.Text = "印刷").PerformClick())
             form.OkurijyoPrint.cmbOkurijyo.SelectedValue = "1100510"
             Tick(form, "D17-G1")
             form.OkurijyoPrint.cmdOkurijyo.PerformClick()
-            Assert.Equal({"宛先ラベル発行または集荷依頼票発行を開始します。よろしいですか？"}, driver.Messages)
-            Assert.Equal(0, previews)
-            Assert.Equal(Shown(form).IndexOf("D17-G2") + 1, form.frgGrid.Row)
+            Assert.Equal("宛先ラベル発行または集荷依頼票発行を開始します。よろしいですか？", driver.Messages(0))
         End Using
-        Assert.Equal("", Value("SELECT tsuiseki_no FROM T070DpcPlnTrxHer_1 WHERE kanri_no = :kanri", "D17-G1"))
+        For Each kanri As String In {"D17-G1", "D17-G2"}
+            Assert.Matches("^12345\d{7}$", Value("SELECT tsuiseki_no FROM T070DpcPlnTrxHer_1 WHERE kanri_no = :kanri", kanri))
+        Next
     End Sub
 
     <Fact>
@@ -397,7 +395,7 @@ Public Class Part002ActionTests
     <Fact>
     Public Sub D18_BulkFareWritesTheAmountsAndCountsThem()
         AddShipment("D18-P", "運賃 一")
-        AddShipment("D18-M", "運賃 二", "2100110", "3")
+        AddShipment("D18-M", "運賃 二", "2100110", "1")
         Using driver As New FormDriver, form = FormDriver.Open(New CustomerDataInquiryForm("0"))
             Tick(form, "D18-P")
             Tick(form, "D18-M")

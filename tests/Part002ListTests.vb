@@ -77,12 +77,14 @@ Public Class Part002ListTests
     <Fact>
     Public Sub D2_SearchByPostalGroupKeepsOnlyThatKind()
         AddShipment("D2-YUPACK", "種別 一")
-        AddShipment("D2-MAIL", "種別 二", "2100110", "3")
+        AddShipment("D2-MAIL", "種別 二", "2100110", "1")
         Using driver As New FormDriver, form = FormDriver.Open(New CustomerDataInquiryForm("0"))
-            form.chkYUBIN_SBT3.Checked = True
+            form.chkYUBIN_SBT1.Checked = True
             form.btnSearch.PerformClick()
             Assert.Contains("D2-MAIL", Shown(form))
             Assert.DoesNotContain("D2-YUPACK", Shown(form))
+            ' the grid names the kind as the check box does
+            Assert.Equal(form.chkYUBIN_SBT1.Text, form.frgGrid.Cols("yubin_sbt").DataMap(form.frgGrid(Shown(form).IndexOf("D2-MAIL") + 1, "yubin_sbt")))
         End Using
     End Sub
 
@@ -120,7 +122,7 @@ Public Class Part002ListTests
     <Fact>
     Public Sub D4_LabelTypeFiltersTheList()
         AddShipment("D4-PACK", "種類 一")
-        AddShipment("D4-MAIL", "種類 二", "2100110", "3")
+        AddShipment("D4-MAIL", "種類 二", "2100110", "1")
         Using driver As New FormDriver, form = FormDriver.Open(New CustomerDataInquiryForm("0"))
             form.OkurijyoPrint.cmbOkurijyo.SelectedValue = "2100110"
             Assert.Contains("D4-MAIL", Shown(form))
@@ -164,6 +166,7 @@ Public Class Part002ListTests
             FormDriver.Invoke(form, "Frm420107M03P01V01_KeyDown", form, New KeyEventArgs(Keys.Control Or Keys.A))
             Assert.True(form.chkAll.Checked)
             Assert.Equal(Shown(form).Count, form.frgGrid.GetSelectCount())
+            Assert.Equal(String.Format("選択件数：{0:#,##0}", Shown(form).Count), form.lblSelectedCnt.Text)
         End Using
     End Sub
 

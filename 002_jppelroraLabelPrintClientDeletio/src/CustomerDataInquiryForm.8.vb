@@ -274,7 +274,7 @@ Partial Public Class CustomerDataInquiryForm
                 isEditeable = False
             End If
 
-            Return isEditeable
+            Return True
 
         End If
 

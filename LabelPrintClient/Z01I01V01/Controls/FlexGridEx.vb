@@ -42,6 +42,8 @@ Namespace Z01I01V01.Controls
             For row As Integer = Rows.Fixed To Rows.Count - 1
                 Me(row, SelectColumn) = m_AllCheckBox.Checked
             Next
+            ' 画面は選択件数とボタンを行の選択の変更 (AfterSelChange) で更新する
+            OnSelectionChanged(EventArgs.Empty)
         End Sub
 
         ''' <summary>「選択」にチェックのある行の数</summary>
