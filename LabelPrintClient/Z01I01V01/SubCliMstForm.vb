@@ -16,6 +16,7 @@ Namespace Z01I01V01
 
         Private ReadOnly m_List As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False,
                                                           .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .MultiSelect = False}
+        Private ReadOnly m_ProjectId As String
 
         Public Sub New(ByVal projectId As String)
             Text = "顧客選択"
@@ -32,8 +33,6 @@ Namespace Z01I01V01
             AddHandler m_List.CellDoubleClick, Sub(sender, e) If e.RowIndex >= 0 Then DialogResult = DialogResult.OK
             m_ProjectId = projectId
         End Sub
-
-        Private ReadOnly m_ProjectId As String
 
         ''' <summary>一覧は表示するときに読む (呼び出し側が BranchFlg などを設定した後)</summary>
         Protected Overrides Sub OnLoad(ByVal e As EventArgs)
