@@ -557,8 +557,9 @@ Partial Public Class COM_FILE_CONVERT
         Catch ex As Exception
             '例外内容をログ出力
             norollback = False
-            ' The exception is logged and not rethrown, so the caller sees a normal return.
+            ' The exception is logged and rethrown, so the caller sees the failure.
             WriteErrLog.WriteErrLog(ex, False)
+            Throw
 
         Finally
             ' Rollback runs only after a failure, and no commit is made here.

@@ -774,11 +774,17 @@ Partial Public Class COM_FILE_CONVERT
             Me.ShrJIS_EndZip()
             If Not keyTable Is Nothing Then
                 ' These updates and the commit run whenever keyTable is set, on success, on a
-                ' False return and after an exception alike.
-                UpdateWarningData()
-                UpdateCautionData()
-                DeleteErrorData()
-                m_DataAccess.Commit()
+                ' False return and after an exception alike, also when one of them fails.
+                Try
+                    UpdateWarningData()
+                Finally
+                    Try
+                        UpdateCautionData()
+                    Finally
+                        DeleteErrorData()
+                        m_DataAccess.Commit()
+                    End Try
+                End Try
             End If
         End Try
 
