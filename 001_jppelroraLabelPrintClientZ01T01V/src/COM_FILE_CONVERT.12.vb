@@ -108,10 +108,11 @@ Partial Public Class COM_FILE_CONVERT
             End If
 
         Catch ex As Exception
-            ' The error is logged and not rethrown, so the caller continues. The Finally block
+            ' The error is logged and rethrown to the caller. The Finally block
             ' rolls back the transaction.
             IsSuccess = False
             WriteErrLog.WriteErrLog(ex, False)
+            Throw
         Finally
             '正常終了でない場合、ロールバック
             If IsSuccess = False Then
@@ -189,6 +190,7 @@ Partial Public Class COM_FILE_CONVERT
         Catch ex As Exception
             IsSuccess = False
             WriteErrLog.WriteErrLog(ex, False)
+            Throw
         Finally
             '正常終了でない場合、ロールバック
             If IsSuccess = False Then
