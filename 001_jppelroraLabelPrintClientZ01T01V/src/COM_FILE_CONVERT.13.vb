@@ -553,7 +553,6 @@ Partial Public Class COM_FILE_CONVERT
             ' This variable points at the shared table itself; clearing it does not clear
             ' m_dtConvrnDlvCla.
             If dtConvrnDlvCla IsNot Nothing Then
-                dtConvrnDlvCla.Dispose()
                 dtConvrnDlvCla = Nothing
             End If
         End Try
