@@ -418,13 +418,13 @@ Partial Public Class COM_FILE_CONVERT
 
                 If isProlate Then
 
-                    ' Item1 is the value of the column's first group, not the column name.
-                    If Not result.Contains(pattern1.First().Item1) Then
-                        result.Add(pattern1.First().Item1)
+                    ' Adds the names of both matching columns.
+                    If Not result.Contains(columns(rowIdx)) Then
+                        result.Add(columns(rowIdx))
                     End If
 
-                    If Not result.Contains(pattern2.First().Item1) Then
-                        result.Add(pattern2.First().Item1)
+                    If Not result.Contains(columns(columnIdx)) Then
+                        result.Add(columns(columnIdx))
                     End If
                 End If
 
