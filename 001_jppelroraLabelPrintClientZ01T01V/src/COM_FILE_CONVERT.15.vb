@@ -186,11 +186,11 @@ Partial Public Class COM_FILE_CONVERT
     Private Function YubinFormat(ByVal argYubinNo As String) As String
         YubinFormat = String.Empty
 
-        ' Removes every hyphen, then puts one after the fourth character: 1234567 and 123-4567
-        ' both give 1234-567. Four or fewer characters stay without a hyphen.
+        ' Removes every hyphen, then puts one after the third character: 1234567 and 123-4567
+        ' both give 123-4567. Three or fewer characters stay without a hyphen.
         YubinFormat = argYubinNo.Replace("-", "")
-        If YubinFormat.Length > 4 Then
-            YubinFormat = YubinFormat.Substring(0, 4) & "-" & YubinFormat.Substring(4)
+        If YubinFormat.Length > 3 Then
+            YubinFormat = YubinFormat.Substring(0, 3) & "-" & YubinFormat.Substring(3)
         End If
 
     End Function
@@ -253,6 +253,7 @@ Partial Public Class COM_FILE_CONVERT
                     ' Steps past the closing siege so the next field starts after the divider.
                     l_intDeviderPosition = l_intDeviderPosition + 1
                 End If
+                l_intDeviderPosition = l_intDeviderPosition + Len(l_strDivider) - 1
             End If
 
         Loop
