@@ -470,12 +470,14 @@ Partial Public Class COM_FILE_CONVERT
                 zeroFillLength = size - zeroFillString.LpcLength
                 If zeroFillLength > 0 Then
                     formatted = String.Empty.PadLeft(zeroFillLength, "0"c) & value
+                    isFormatted = True
                 End If
             Case InnerConvertType.FillHalf_Space
                 halfSpaceString = New LpcString(value)
                 halfSpaceLength = size - halfSpaceString.LpcLength
                 If halfSpaceLength > 0 Then
                     formatted = value & String.Empty.PadLeft(halfSpaceLength)
+                    isFormatted = True
                 End If
             Case InnerConvertType.FillFull_Space
                 fullSpaceString = New LpcString(value)
@@ -488,6 +490,7 @@ Partial Public Class COM_FILE_CONVERT
                     ' the gap is 3, which gives one space. An odd leftover unit is never
                     ' filled.
                     formatted = value & String.Empty.PadLeft(Decimal.ToInt32(fullSpaceCount), ChrW(&H3000))
+                    isFormatted = True
                 End If
             Case Else
                 ' Any other type is treated as a set of flags. Only the bits it shares with
