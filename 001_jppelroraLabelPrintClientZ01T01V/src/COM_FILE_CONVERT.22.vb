@@ -25,7 +25,7 @@ Partial Public Class COM_FILE_CONVERT
         End If
 
         Dim dtOutput As DateTime
-        Dim strYear As String = DateTime.Today.Year.ToString
+        Dim strYear As String = dtBaseDateTime.Year.ToString
 
         '閏年対応
         If strDate = "02/29" Then
@@ -358,11 +358,12 @@ Partial Public Class COM_FILE_CONVERT
                     Threading.Thread.Sleep(100)
                     Exit For
                 Catch ex As Exception
-                    ' Copy failures are logged only on the fifth attempt and do not change the
-                    ' return value. False is returned only when an exception escapes outside
-                    ' the inner handlers.
+                    ' Copy failures are logged only on the fifth attempt, which makes the
+                    ' function return False. False is also returned when an exception escapes
+                    ' outside the inner handlers.
                     If i = 5 Then
                         WriteErrLog.WriteErrLog(ex)
+                        ret = False
                     End If
                 End Try
             Next
