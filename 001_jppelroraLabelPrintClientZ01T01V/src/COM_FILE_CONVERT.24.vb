@@ -63,7 +63,7 @@ Partial Public Class COM_FILE_CONVERT
 						result = BizEx.GetDaibikiKbnShitenCyokusetsu(trxData, shohinRow, shohinTable, shitenTable, matomeKbn, BizCommonEx.GETKIND.SHOHIN)
 					Case "2"
 						Dim zenkokuTable As New DataTable()
-						result = Not BizEx.GetDaibikiKbnZenkoku(trxData, shohinRow, shohinTable, shitenTable, zenkokuTable, matomeKbn, BizCommonEx.GETKIND.SHOHIN)
+						result = BizEx.GetDaibikiKbnZenkoku(trxData, shohinRow, shohinTable, shitenTable, zenkokuTable, matomeKbn, BizCommonEx.GETKIND.SHOHIN)
 				End Select
 			Case Else
 				result = False
