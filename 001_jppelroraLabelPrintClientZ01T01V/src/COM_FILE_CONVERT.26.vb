@@ -499,7 +499,7 @@ Partial Public Class COM_FILE_CONVERT
         Dim OKingaku As Decimal = 0
         ' Same inclusive brackets, also matched on SokinKbn. dt needs that column, and
         ' argsokin_kbn must not be Nothing.
-        Dim XDr() As DataRow = dt.Select("KingakuFrom <= " & IKingaku.ToString() & " and KingakuTo >= " & IKingaku.ToString() & " and SokinKbn = " & argsokin_kbn.Trim())
+        Dim XDr() As DataRow = dt.Select("KingakuFrom <= " & IKingaku.ToString() & " and KingakuTo >= " & IKingaku.ToString() & " and SokinKbn = '" & argsokin_kbn.Trim().Replace("'", "''") & "'")
         For Each dr As DataRow In XDr
             OKingaku = Utility.Core.ReplaceNullValueAsLong(dr.Item("OutKingaku"), 0)
             Exit For
