@@ -109,7 +109,7 @@ Partial Public Class COM_FILE_CONVERT
             Dim needFields = From e In conditions.Distinct
                              Let fieldname = e("FIELD_NM").ToString.Trim.ToLower,
                                 itempos = Core.ReplaceNullValueAsInteger(
-                                   e("ITEM_POS"), 0)
+                                   e("ITEM_POS"), Integer.MaxValue)
                              Order By itempos, fieldname
                              Select e
 
@@ -146,11 +146,11 @@ Partial Public Class COM_FILE_CONVERT
                             ' ITEM_POS is a 1-based column number in the record list. A
                             ' missing or zero ITEM_POS gives index -1 and throws.
                             workData = New LpcString(xValue.Item(itempos - 1).ToString)
-                            ' In this path split_srt is passed to substringB unchanged. The
-                            ' fixed-length path subtracts 1 first.
-                            xOneValue = xOneValue + workData.substringB(spltsrt, spltlen)
+                            ' split_srt is 1-based, as in the fixed-length path, so 1 is
+                            ' subtracted first.
+                            xOneValue = xOneValue + workData.substringB(spltsrt - 1, spltlen)
                             workData = New LpcString(yValue.Item(itempos - 1).ToString)
-                            yOneValue = yOneValue + workData.substringB(spltsrt, spltlen)
+                            yOneValue = yOneValue + workData.substringB(spltsrt - 1, spltlen)
                         Else
                             xOneValue = xOneValue + xValue.Item(itempos - 1).ToString
                             yOneValue = yOneValue + yValue.Item(itempos - 1).ToString
@@ -186,7 +186,7 @@ Partial Public Class COM_FILE_CONVERT
                         ElseIf yPaseParam Then
                             retOrder = 1
                         Else
-                            retOrder = 1
+                            retOrder = 0
                         End If
                     Case "3"
                         ' These initial values are always overwritten, because TryParse sets
@@ -206,10 +206,10 @@ Partial Public Class COM_FILE_CONVERT
                         ElseIf yPaseParam Then
                             retOrder = 1
                         Else
-                            retOrder = 1
+                            retOrder = 0
                         End If
                     Case Else
-                        retOrder = 1
+                        retOrder = 0
                 End Select
 
                 ' The first field that differs decides the order. Later fields only break
