@@ -55,6 +55,8 @@ Partial Public Class COM_FILE_CONVERT
         End If
         'Shift_JISライブラリの初期化（JIS変換）
         If Me.ShrJIS_InitJis() = -1 Then
+            Me.ShrJIS_FinZip()
+            Me.ShrJIS_EndZip()
             Return False
         End If
 
@@ -396,8 +398,8 @@ Partial Public Class COM_FILE_CONVERT
                     Max_Pos = Core.ReplaceNullValueAsLong(dtMaxPos.Rows(0)("ITEM_POS"), 0)
 
                     ' An .xls sheet has at most 256 columns, so reading is capped at 255. The
-                    ' extension check is case-sensitive, so ".XLS" is not capped.
-                    If Path.GetExtension(m_argPath) = ".xls" AndAlso Max_Pos > 255 Then
+                    ' extension check ignores case, so ".XLS" is capped too.
+                    If String.Equals(Path.GetExtension(m_argPath), ".xls", StringComparison.OrdinalIgnoreCase) AndAlso Max_Pos > 255 Then
                         Max_Pos = 255
                     End If
 
@@ -663,11 +665,12 @@ Partial Public Class COM_FILE_CONVERT
 
                     End If
 
-                    ' Unlike forms 1 and 2, a False result here does not end the function.
-                    ' Processing goes on to the counts below and can return True.
+                    ' As in forms 1 and 2, a False result here ends the function.
                     If FixDataUpdata() Then
                         'データの更新をコミット
                         m_DataAccess.Commit()
+                    Else
+                        Return False
                     End If
                 Case Else
                     Return False
