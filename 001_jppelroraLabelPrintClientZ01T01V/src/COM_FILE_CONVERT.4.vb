@@ -83,7 +83,7 @@ Partial Public Class COM_FILE_CONVERT
             ' / 40 = 2.5, also truncated to 2.
             Dim Recroop As Decimal = DataArrayList.Count / 100
             Dim recCount As Integer = Decimal.Truncate(Recroop)
-            If recCount <= 0 Then
+            If recCount <= 0 AndAlso DataArrayList.Count > 0 Then
                 Recroop = 100 / DataArrayList.Count
                 recCount = Decimal.Truncate(Recroop)
             End If
@@ -566,6 +566,7 @@ Partial Public Class COM_FILE_CONVERT
 
         Catch ex As Exception
             MsgBox(ex.Message.ToString, MsgBoxStyle.Critical, "警告")
+            Return False
         Finally
         End Try
         Return True
