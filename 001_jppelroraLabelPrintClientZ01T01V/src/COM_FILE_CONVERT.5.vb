@@ -97,7 +97,7 @@ Partial Public Class COM_FILE_CONVERT
             ' than 100 rows the quotient is 0, and the step becomes 100 divided by the count, so
             ' 40 rows give 2.
             Dim MaxValue = CInt(Math.Truncate(New Decimal(DataArrayList.Count / 100)))
-            If MaxValue <= 0 Then
+            If MaxValue <= 0 AndAlso DataArrayList.Count > 0 Then
                 MaxValue = CInt(Math.Truncate(New Decimal(100 / DataArrayList.Count)))
             End If
             Dim State_cnt As Integer = 0
@@ -757,9 +757,9 @@ Partial Public Class COM_FILE_CONVERT
                                                                 intTorikomi_Err_Flg, intRec_Cnt, intHeadItemOutLine) Then
                                                 Return False
                                             End If
-                                            '異常終了
-                                            blnErrer = False        'エラーフラグ初期化
                                         End If
+                                        '異常終了
+                                        blnErrer = False        'エラーフラグ初期化
 
                                     Catch ext As Exception
                                         blnErrer = False        '異常終了
@@ -977,10 +977,13 @@ Partial Public Class COM_FILE_CONVERT
             End If
 
         Catch ext As Exception
-            ' Any exception that escapes the loop is shown in a message box, and the method still
-            ' returns True. Only missing master settings, a False from CheckTable and a failed
-            ' InsertEmkSyorino return False.
+            ' Any exception that escapes the loop is shown in a message box, the uncommitted work
+            ' is discarded by closing the connection, and the method returns False.
             MsgBox(ext.Message.ToString(), MsgBoxStyle.Critical, "警告")
+            If m_DataAccess.IsOpening = True Then
+                m_DataAccess.Close()
+            End If
+            Return False
         End Try
 
         Return True
