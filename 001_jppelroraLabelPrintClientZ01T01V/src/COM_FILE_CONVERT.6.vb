@@ -308,6 +308,7 @@ Partial Public Class COM_FILE_CONVERT
                 '分割指定があるか、取込項目が格納された配列の中に取込対象が複数存在するか
                 If SplitStart <> 0 AndAlso SplitLength <> 0 Or arrstrItem IsNot Nothing AndAlso arrstrItem.Length > 1 Then
                     Dim _strItem_new As String = String.Empty
+                    If arrstrItem Is Nothing Then arrstrItem = New String() {tmpstrItem}
                     For cnt As Integer = 0 To arrstrItem.Length - 1
                         tmpstrItem = arrstrItem(cnt)
                         ' Each part is split with the settings of its own format row, arrItem
