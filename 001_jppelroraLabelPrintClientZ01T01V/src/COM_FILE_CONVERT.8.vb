@@ -330,7 +330,11 @@ Partial Public Class COM_FILE_CONVERT
 
                     yuso_kosu = 1
                     If Not GetFieldValue("yuso_kosu", ItemNewDataTable).Equals(String.Empty) Then
-                        yuso_kosu = Integer.Parse(GetFieldValue("yuso_kosu", ItemNewDataTable))
+                        If Not Integer.TryParse(GetFieldValue("yuso_kosu", ItemNewDataTable), yuso_kosu) Then
+                            Call InsertTorikomiMeisaiPrint(LoopCount, "yuso_kosu", "BJ", "04", GetFieldValue("yuso_kosu", ItemNewDataTable), "3", printKbn, renban)
+                            IsImportableData = "3"
+                            Exit Function
+                        End If
                     End If
 
                     If yuso_kosu > 1 Then
@@ -2386,7 +2390,7 @@ Partial Public Class COM_FILE_CONVERT
         haitatsushitei_ymd = GetFieldValue("haitatsushitei_ymd", ItemNewDataTable)
         If Not String.IsNullOrEmpty(haitatsushitei_ymd) Then
             '発送予定日より前の配達指定日
-            If haitatsushitei_ymd < haisoyotei_ymd Then
+            If haitatsushitei_ymd.Replace("/", "") < haisoyotei_ymd.Replace("/", "") Then
                 errTorikomiNO = torikomiNO
                 If printtype <> "3" AndAlso printtype <> "2" Then
                     result = "1"
@@ -2395,7 +2399,9 @@ Partial Public Class COM_FILE_CONVERT
                 End If
                 Call SetField("haitatsushitei_ymd", "", ItemNewDataTable)
                 Call InsertTorikomiMeisaiPrint(LoopCount, "haitatsushitei_ymd", "AF", errTorikomiNO, "", printtype, printKbn, renban)
-                IsImportableData = result
+                If IsImportableData <> "3" Then
+                    IsImportableData = result
+                End If
             End If
 
             If RenkeiSaki Then
@@ -2558,7 +2564,9 @@ Partial Public Class COM_FILE_CONVERT
                 printtype = "2"
             End If
             Call InsertTorikomiMeisaiPrint(LoopCount, "play_ymd", "AG", torikomiNO, "", printtype, printKbn, renban)
-            IsImportableData = result
+            If IsImportableData <> "3" Then
+                IsImportableData = result
+            End If
         End If
 
         '着払と代引の組み合わせは不可
