@@ -149,7 +149,9 @@ Partial Public Class COM_FILE_CONVERT
 
                 ' No row means the record is absent or has only one parcel, and it is left as
                 ' is.
-                dr = pq.GetFirstRow()
+                Using pq
+                    dr = pq.GetFirstRow()
+                End Using
 
                 If Not dr Is Nothing Then
                     ' Runs yuso_kosu - 1 times. For yuso_kosu = 3 the original is renumbered
@@ -441,7 +443,7 @@ Partial Public Class COM_FILE_CONVERT
                 Dim kanriNo As String = String.Empty
                 ' Drops the 8-character member ID and parses the rest as a number: "M1
                 ' 0000000000000042" gives "0000000000000042", which is 42.
-                kanriNo = Mid(ReplaceNullValueAsString(dr("kanri_no"), String.Empty).Trim, 9)
+                kanriNo = Mid(ReplaceNullValueAsString(dr("kanri_no"), String.Empty).Trim, 9).Replace(" ", String.Empty)
 
                 Dim currentKanriNo As Decimal = Convert.ToDecimal(kanriNo)
 
