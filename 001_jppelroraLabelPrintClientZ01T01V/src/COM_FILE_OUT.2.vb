@@ -281,7 +281,7 @@ Partial Public Class COM_FILE_OUT
 
                     ' Append is False, so an existing file is replaced. The file is created before
                     ' any row is formatted.
-                    Dim objStreamWriter As New StreamWriter(m_argPath, False, enc) ' For CSV data
+                    Using objStreamWriter As New StreamWriter(m_argPath, False, enc) ' For CSV data
                     Dim sbDataLine As New System.Text.StringBuilder
                     Dim strHeadLine As String = String.Empty
 
@@ -363,6 +363,7 @@ Partial Public Class COM_FILE_OUT
                     ' header always comes first.
                     objStreamWriter.Write(strHeadLine & sbDataLine.ToString)
                     objStreamWriter.Close()
+                    End Using
                 Case "2" 'EXCEL
 
                     ' Excel操作を行うコンポーネントの作成 
