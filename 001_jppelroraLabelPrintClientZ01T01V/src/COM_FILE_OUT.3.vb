@@ -205,16 +205,17 @@ Partial Public Class COM_FILE_OUT
                 rtn = False
             Else
                 'シグマ－プロ課税フィルタマスタが存在しない場合はデータ無し
+                If argOutDataTable Is Nothing Then
+                    argOutDataTable = resultTable.Clone()
+                End If
                 rtn = True
             End If
 
         End If
 
-        ' The return value depends only on whether any rows were collected. A table still Nothing
-        ' counts as no data.
-        If argOutDataTable Is Nothing OrElse argOutDataTable.Rows.Count = 0 Then
-            rtn = False
-        Else
+        ' When no rows were collected (a table still Nothing counts as no data), the result of
+        ' the filter master check above stands.
+        If argOutDataTable IsNot Nothing AndAlso argOutDataTable.Rows.Count > 0 Then
             rtn = True
         End If
 
