@@ -2334,8 +2334,8 @@ Partial Public Class COM_FILE_OUT
 
                                     FormatDate(HassouYmd, "yyyy-MM-dd")
 
-                                    ConvertItemFixString = HassouYmd
                                 End If
+                                ConvertItemFixString = HassouYmd
 
                             ' An @@_ tag with no matching case gives an empty column. A
                             ' misspelled tag therefore produces blank output without raising
