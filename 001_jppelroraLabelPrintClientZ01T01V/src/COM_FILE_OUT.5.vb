@@ -141,7 +141,7 @@ Partial Public Class COM_FILE_OUT
                 'YP2015 change start
                 strYubinSbt = String.Empty
                 If argValRow.Table.Columns.Contains("yubin_sbt") = True Then
-                    strYubinSbt = Core.ReplaceNullValueAsString(argValRow("yubin_sbt").trim, String.Empty)
+                    strYubinSbt = Core.ReplaceNullValueAsString(argValRow("yubin_sbt"), String.Empty).Trim
                 End If
                 If strYubinSbt.Equals(String.Empty) = True Then
                     returnVal = Core.ReplaceNullValueAsString(m_hHaitatsushiteiZonKbnList.Item(argFieldVal), returnVal)
