@@ -253,12 +253,6 @@ Partial Public Class DataImportExportForm
         ds = LoadFormInfo()
         dt = ds.Tables(0)
 
-        ' The file is deleted before the Try. Any error below is swallowed, which leaves no file
-        ' and loses every user's saved filters.
-        If File.Exists(FileNm) Then   '既に存在していたら削除
-            File.Delete(FileNm)
-        End If
-
         Try
             Dim FormExist As Boolean = True
             Dim z As Integer
@@ -306,7 +300,7 @@ Partial Public Class DataImportExportForm
             End If
 
             '新規ファイルストリームを開く
-            newFileStream = New FileStream(FileNm, FileMode.Create)
+            newFileStream = New FileStream(FileNm & ".tmp", FileMode.Create)
             streamWriter = New System.IO.StreamWriter(newFileStream, System.Text.Encoding.Unicode)
 
             ' ds still holds dt, so the updated and appended rows are what get written.
@@ -315,6 +309,13 @@ Partial Public Class DataImportExportForm
             streamWriter.Flush()
             streamWriter.Close()
             newFileStream.Close()
+
+            ' The content is written to a temporary file first. The old file is replaced only
+            ' once the new one is complete, so an error above leaves the old file in place.
+            If File.Exists(FileNm) Then   '既に存在していたら削除
+                File.Delete(FileNm)
+            End If
+            File.Move(FileNm & ".tmp", FileNm)
             Exit Sub
 
         Catch ex As Exception
