@@ -207,15 +207,15 @@ Partial Public Class FileOutEntity
 
                 Dim dt As New DataTable
                 Dim count As Integer = query.Fill(dt)
-                ' An empty result gives Nothing, not an empty table. Because the catch logs
-                ' and does not rethrow, a failed query also returns Nothing. Callers must test
-                ' for Nothing before reading rows.
+                ' An empty result gives Nothing, not an empty table. A failed query is logged
+                ' and rethrown. Callers must test for Nothing before reading rows.
                 If count > 0 Then
                     ret = dt
                 End If
 
             Catch ex As Exception
                 WriteErrLog.WriteErrLog(ex, False)
+                Throw ex
             Finally
                 query.Close()
             End Try
@@ -901,12 +901,12 @@ Partial Public Class FileOutEntity
                 Next
 
                 Dim result As Object = query.ExecuteScalar()
-                ' Errors are logged and not rethrown, so a failed count returns 0, the same
-                ' value as an empty table.
+                ' Errors are logged and rethrown, so a failed count is not reported as 0.
                 count = Convert.ToInt32(result)
 
             Catch ex As Exception
                 WriteErrLog.WriteErrLog(ex)
+                Throw ex
             Finally
                 query.Close()
             End Try
@@ -1525,12 +1525,13 @@ Partial Public Class FileOutEntity
                 selectSql.Fill(dt)
                 m_Hndlng = dt
             Catch ex As Exception
-                If Not selectSql Is Nothing Then
-                    selectSql.Dispose()
-                End If
                 WriteErrLog.WriteErrLog(ex, False)
                 WriteErrLog.WriteErrLog(New ApplicationException("SQL:" & sqlSb.ToString), False)
                 Throw ex
+            Finally
+                If Not selectSql Is Nothing Then
+                    selectSql.Dispose()
+                End If
             End Try
         End If
 
