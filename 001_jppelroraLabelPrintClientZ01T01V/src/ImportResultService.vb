@@ -102,6 +102,8 @@ Public Class ImportResultService
           Forms.PrintPreviewForm.ShowViewer(rpt)
         Else
           rpt.Document.Print()
+          rpt.Document.Dispose()
+          rpt.Dispose()
         End If
         result = True
       Else

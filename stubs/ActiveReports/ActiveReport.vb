@@ -109,6 +109,10 @@ Namespace DataDynamics.ActiveReports
             m_Used += s.Height
         End Sub
 
+        Public Sub Dispose()
+            Document.Dispose()
+        End Sub
+
         Private Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
 

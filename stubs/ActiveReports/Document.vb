@@ -49,6 +49,10 @@ Namespace DataDynamics.ActiveReports.Document
                 pd.Print()
             End Using
         End Sub
+
+        Public Sub Dispose()
+            Pages.Clear()
+        End Sub
     End Class
 
 End Namespace
