@@ -425,6 +425,8 @@ Public Class LabelPrintQueries
         Finally
             If errFlg = False Then
                 accessor.Commit()
+            Else
+                accessor.Rollback()
             End If
 
         End Try
@@ -501,12 +503,14 @@ Public Class LabelPrintQueries
     Public Shared Function IsEnableCheckDigit(ByVal no As Decimal, _
                                               ByVal digitType As String, _
                                               ByVal tsuisekiNoLength As Integer) As Boolean
-        ' The last digit is dropped by dividing by 10 and truncating, then recomputed with
-        ' AddDigit and compared with the full number. Example with method "7": 1234564 gives
+        ' Except for method "0", the last digit is dropped by dividing by 10 and truncating,
+        ' then recomputed with AddDigit and compared with the full number. Example with method "7": 1234564 gives
         ' 123456, which gives 1234564 again, so it is valid; 1234565 is rejected.
         Dim digitWork As Decimal = no
-        digitWork = digitWork / 10
-        digitWork = Decimal.Truncate(digitWork)
+        If Not digitType.Trim.Equals("0") Then
+            digitWork = digitWork / 10
+            digitWork = Decimal.Truncate(digitWork)
+        End If
         digitWork = AddDigit(digitWork, digitType)
         Return digitWork = no
     End Function
@@ -647,9 +651,9 @@ Public Class LabelPrintQueries
 
                 sqlQuery.Fill(returnValue)
             Catch ex As Exception
-                ' Errors are logged and not rethrown. The returned table may then be empty, so
-                ' an empty result does not prove that no settings row exists.
+                ' Errors are logged and rethrown.
                 WriteErrLog.WriteErrLog(ex)
+                Throw ex
             Finally
                 sqlQuery.Close()
             End Try
