@@ -246,6 +246,7 @@ Partial Public Class CustomerDataInquiryForm
             ' 列項目変更を実施した場合、列のソート情報を初期化する
             frgGrid.SortByTable(column_xml_id, frgGrid.Name)
         End If
+        columnChangeDialog.Dispose()
 
     End Sub
 
