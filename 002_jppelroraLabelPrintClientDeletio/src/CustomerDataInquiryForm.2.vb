@@ -87,9 +87,10 @@ Partial Public Class CustomerDataInquiryForm
                     ' member, PC and user ID. The SystemContext values are space-padded, so
                     ' they are trimmed before comparing; for example "001,001,144" matches
                     ' member "001     ", PC "001 " and user "144" followed by spaces. A null
-                    ' value becomes an empty string, which splits into one part, so indexing
-                    ' part (1) throws.
-                    If strVALUEMEMBER.Split(","c)(0).Equals(SystemContext.ComMemberID.Trim()) AndAlso strVALUEMEMBER.Split(","c)(1).Equals(SystemContext.ComPcID.Trim()) AndAlso strVALUEMEMBER.Split(","c)(2).Equals(SystemContext.LoginUserID.Trim()) Then
+                    ' value becomes an empty string, which splits into one part; rows with
+                    ' fewer than three parts do not match.
+                    Dim strParts As String() = strVALUEMEMBER.Split(","c)
+                    If strParts.Length >= 3 AndAlso strParts(0).Equals(SystemContext.ComMemberID.Trim()) AndAlso strParts(1).Equals(SystemContext.ComPcID.Trim()) AndAlso strParts(2).Equals(SystemContext.LoginUserID.Trim()) Then
                         ' 送り先ユーザー
                         SyukaSakiUser = True
                         ' The first matching row is enough to set the flag. The flag is only
