@@ -136,8 +136,8 @@ Partial Public Class CustomerDataInquiryForm
         ' Only the first condition row is read. A del_kbn of "1" clears all row colours, and empty
         ' or other values keep the status colours.
         If dt.Rows.Count <> 0 Then
-            If Not String.IsNullOrEmpty(dt(0)("del_kbn").ToString) Then
-                If dt(0)("del_kbn").ToString.Equals("1") = True Then
+            If Not String.IsNullOrEmpty(dt.Rows(0)("del_kbn").ToString) Then
+                If dt.Rows(0)("del_kbn").ToString.Equals("1") = True Then
                     '削除データ
                     delFlg = True
                 End If
