@@ -297,8 +297,8 @@ Partial Public Class DpcPlanTrxEntity
         Dim cmbData As jp.pelrora.LabelPrintClient.Z01I01V01.Controls.DropDownItems = SelectPrintItemsForGrid(argStartMode)
         Dim cmbRet As New Dictionary(Of String, String)
         For Each item As Z01I01V01.Controls.DropDownItem In cmbData.GetCollection()
-            ' Dictionary.Add throws if two items share the same Value.
-            cmbRet.Add(item.Value, item.Text)
+            ' Items that share the same Value are kept once.
+            cmbRet(item.Value) = item.Text
         Next
         Return cmbRet
     End Function
@@ -511,6 +511,10 @@ Partial Public Class DpcPlanTrxEntity
 
         Catch ex As System.Exception
             Throw ex
+        Finally
+            If ps IsNot Nothing Then
+                ps.Dispose()
+            End If
         End Try
     End Function
 
