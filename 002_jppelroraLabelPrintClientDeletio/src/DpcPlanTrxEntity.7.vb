@@ -68,6 +68,8 @@ Partial Public Class DpcPlanTrxEntity
                 sbSql.AppendLine(" AND CONSTANT01 = kanri_no )")
                 dpque = lclsDA.CreatePreparedQuery(sbSql.ToString)
                 dpque.ExecuteNoQuery()
+                dpque.Dispose()
+                dpque = Nothing
 
                 sbSql = New StringBuilder
                 ' This runs only after the address update and only when a shop was found. Rows
@@ -94,6 +96,8 @@ Partial Public Class DpcPlanTrxEntity
             lclsDA.Rollback()
             WriteErrLog.WriteErrLog(ex, False)
             Throw ex
+        Finally
+            If dpque IsNot Nothing Then dpque.Dispose()
         End Try
 
     End Sub
@@ -148,6 +152,7 @@ Partial Public Class DpcPlanTrxEntity
                     If dtb.Rows.Count > 0 Then
                         Result = True
                     End If
+                    dpque.Dispose()
 
                 Catch ex As Exception
                     ' On failure the query is disposed before the exception is passed on.
@@ -196,6 +201,7 @@ Partial Public Class DpcPlanTrxEntity
                     If dtb.Rows.Count > 0 Then
                         Result = True
                     End If
+                    dpque.Dispose()
 
                 Catch ex As Exception
                     If dpque IsNot Nothing Then dpque.Dispose()
