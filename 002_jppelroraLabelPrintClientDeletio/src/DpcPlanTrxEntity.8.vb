@@ -359,11 +359,11 @@ Partial Public Class DpcPlanTrxEntity
 
         ' Every field that affects the fare must appear in the key. Otherwise different
         ' shipments would share one cached result.
-        If m_hUnchinParamYupack.Item(YupackUnchinParameterToString(unchinParam)) Is Nothing Then
+        If m_hUnchinParamYupack.Item(YupackUnchinParameterToString(unchinParam) & "|" & oblexpfree.ToString()) Is Nothing Then
 
 
-            ' The key does not record oblexpfree. Whichever calculator runs first for a key
-            ' supplies the result for all later calls with that key.
+            ' The key also records oblexpfree, so each calculator keeps its own cached
+            ' results.
             If oblexpfree Then
                 unchinResult = UnchinCalculator.CalculateYuPackUnchin(unchinParam)
 
@@ -376,11 +376,11 @@ Partial Public Class DpcPlanTrxEntity
 
             End If
 
-            m_hUnchinParamYupack.Add(YupackUnchinParameterToString(unchinParam), unchinResult)
+            m_hUnchinParamYupack.Add(YupackUnchinParameterToString(unchinParam) & "|" & oblexpfree.ToString(), unchinResult)
 
 
         Else
-            unchinResult = CType(m_hUnchinParamYupack.Item(YupackUnchinParameterToString(unchinParam)), YuPackUnchinResult)
+            unchinResult = CType(m_hUnchinParamYupack.Item(YupackUnchinParameterToString(unchinParam) & "|" & oblexpfree.ToString()), YuPackUnchinResult)
         End If
 
         Return unchinResult
