@@ -27,7 +27,7 @@ Partial Public Class DpcPlanTrxEntity
         If String.IsNullOrEmpty(SystemContext.LoginGroupID.Trim) Then
             yubinParam.login_group_id = String.Empty.PadRight(30, "Z"c)
         Else
-            yubinParam.login_group_id = SystemContext.LoginUserID
+            yubinParam.login_group_id = SystemContext.LoginGroupID
         End If
         yubinParam.login_user_id = SystemContext.LoginUserID
         ' Null values default to "2" for yubin_sbt and "0" for the other kinds.
@@ -467,15 +467,15 @@ Partial Public Class DpcPlanTrxEntity
                         InsertHeadData_3(cmn, data.Head)
                     Next
 
-                    ret = True
-
                     cmn.Commit()
+
+                    ret = True
 
                 End If
 
             Catch ex As Exception
                 ' Rollback runs before the message is shown. ret is still False here, because
-                ' it is only set to True just before Commit.
+                ' it is only set to True after Commit.
                 cmn.Rollback()
                 Windows.Forms.MessageBox.Show(ex.Message, "エラー", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
             End Try
