@@ -157,11 +157,12 @@ Public Class Sub420107M01P01V01_3
     End Sub
 
     Private Sub btnHAISOYOTEIDD_YMD_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHAISOYOTEIDD_YMD.Click
-        Dim SubDateForm As New SubDateForm()
-        If SubDateForm.ShowDialog = Windows.Forms.DialogResult.OK Then
-            ' The picked date uses the same eight-digit form that the date field expects.
-            Me.txtHAISOYOTEIDD_YMD.Text = SubDateForm.SelectDate.ToString("yyyyMMdd")
-        End If
+        Using SubDateForm As New SubDateForm()
+            If SubDateForm.ShowDialog = Windows.Forms.DialogResult.OK Then
+                ' The picked date uses the same eight-digit form that the date field expects.
+                Me.txtHAISOYOTEIDD_YMD.Text = SubDateForm.SelectDate.ToString("yyyyMMdd")
+            End If
+        End Using
     End Sub
 
 #End Region
