@@ -117,6 +117,8 @@ Public Class EntT070SepDefLdgShtMstHer
 
 				pQuery = dAccess.CreatePreparedQuery(sb.ToString)
 				pQuery.ExecuteNoQuery()
+				pQuery.Dispose()
+				pQuery = Nothing
 			Next
 		Catch ex As Exception
 			Throw ex
@@ -261,6 +263,8 @@ Public Class EntT070SepDefLdgShtMstHer
 
 				pQuery = dDataAccess.CreatePreparedQuery(sb.ToString)
 				pQuery.ExecuteNoQuery()
+				pQuery.Dispose()
+				pQuery = Nothing
 			Next
 
 		Catch ex As Exception
