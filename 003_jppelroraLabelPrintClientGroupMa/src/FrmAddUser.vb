@@ -129,7 +129,7 @@ Public Class FrmAddUser
     Private Sub flexUser_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles flexUser.MouseDoubleClick
         Dim row As Integer = flexUser.HitTest(e.X, e.Y).Row()
         ' Row 0 is the header row, so double-clicking it selects nothing.
-        If row = 0 Then
+        If row < 1 Then
             Return
         End If
         ' Reuses the OK logic; that handler does not read sender or e.
@@ -153,7 +153,7 @@ Public Class FrmAddUser
                 '同じログイングループは既にパスをチェックして通るため、ここを通ります。
                 SetData(dr)
             Else
-                Dim frmPass As FrmPassword = New FrmPassword(Configuration.SystemContext.ComMemberID, _
+                Using frmPass As FrmPassword = New FrmPassword(Configuration.SystemContext.ComMemberID, _
                                                             Configuration.SystemContext.ComPcID, _
                                                             dr("login_group_id").ToString)
 
@@ -170,6 +170,7 @@ Public Class FrmAddUser
                 Else
                     Exit Sub
                 End If
+                End Using
 
             End If
         Else
