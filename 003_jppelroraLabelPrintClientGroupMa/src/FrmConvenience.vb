@@ -207,9 +207,9 @@ Public Class FrmConvenience
 
         Dim dtbBranchInfo As DataTable
         Dim strGoiraiKeyCd As String = String.Empty
-        ' The code is taken untrimmed here, while CheckItem trims it. The lookup result is only
+        ' The code is trimmed here, as CheckItem trims it. The lookup result is only
         ' used when the seller option is checked.
-        strGoiraiKeyCd = txtGoirai_kokyaku_key_cd.Text
+        strGoiraiKeyCd = txtGoirai_kokyaku_key_cd.Text.Trim
         dtbBranchInfo = CustomerMaster.GetBranchKokyakuByID(strGoiraiKeyCd, strLoginUserID, _
                                                                     strGroup, "1", Nothing)
 
@@ -246,7 +246,7 @@ Public Class FrmConvenience
                 ' Each update begins and commits its own transaction. If BranchUsrLinMst fails,
                 ' the sender settings already written by UpdUsrLinMst stay committed.
                 UpdUsrLinMst(txtHassomotoJoho1.Text, txtHassomotoJoho2.Text, strGoiraiSameflg)
-                BranchUsrLinMst(txtGoirai_kokyaku_key_cd.Text, strbranchshopkbn)
+                BranchUsrLinMst(strGoiraiKeyCd, strbranchshopkbn)
 
                 MessageBox.Show(MessageManger.GetMessage("I0742010013", "出店者・発送元情報設定"), "情報", _
                                    MessageBoxButtons.OK, MessageBoxIcon.Information)
