@@ -72,6 +72,8 @@ Public Class GroupMasterStagingWriter
 
             preGrpHDR = dAccess.CreatePreparedQuery(strSql.ToString)
             preGrpHDR.ExecuteNoQuery()
+            preGrpHDR.Dispose()
+            preGrpHDR = Nothing
 
             '商品区分
             strSql = New StringBuilder()
@@ -103,6 +105,8 @@ Public Class GroupMasterStagingWriter
 
             preGrpHDR = dAccess.CreatePreparedQuery(strSql.ToString)
             preGrpHDR.ExecuteNoQuery()
+            preGrpHDR.Dispose()
+            preGrpHDR = Nothing
 
             'レコード区分
             strSql = New StringBuilder()
@@ -178,6 +182,8 @@ Public Class GroupMasterStagingWriter
 
             pgquery = dAccess.CreatePreparedQuery(strSql.ToString)
             pgquery.ExecuteNoQuery()
+            pgquery.Dispose()
+            pgquery = Nothing
             ' Each statement needs a new builder; appending to the old one would send both
             ' UPDATEs as one text.
             strSql = New StringBuilder()
@@ -194,6 +200,8 @@ Public Class GroupMasterStagingWriter
 
             pgquery = dAccess.CreatePreparedQuery(strSql.ToString)
             pgquery.ExecuteNoQuery()
+            pgquery.Dispose()
+            pgquery = Nothing
 
             strSql = New StringBuilder()
             strSql.AppendLine(" UPDATE T070GrpMstStg ")
@@ -249,6 +257,8 @@ Public Class GroupMasterStagingWriter
 
             pgquery = dAccess.CreatePreparedQuery(strSql.ToString)
             pgquery.ExecuteNoQuery()
+            pgquery.Dispose()
+            pgquery = Nothing
 
             strSql = New StringBuilder()
             strSql.AppendLine(" UPDATE T070GrpMstStg ")
@@ -264,6 +274,8 @@ Public Class GroupMasterStagingWriter
 
             pgquery = dAccess.CreatePreparedQuery(strSql.ToString)
             pgquery.ExecuteNoQuery()
+            pgquery.Dispose()
+            pgquery = Nothing
 
             strSql = New StringBuilder()
             strSql.AppendLine(" UPDATE T070GrpMstStg ")
