@@ -308,6 +308,7 @@ Public Class OfficeFunctions
 
         '空行作成
         LnkageDicDataRow = dt.NewRow()
+        LnkageDicDataRow.Item("lin_shop_cop_cd") = ""
         LnkageDicDataRow.Item("lin_shop_cd") = ""
         LnkageDicDataRow.Item("biz32_a") = ""
         LnkageDicDataRow.Item("biz32_b") = ""
