@@ -376,6 +376,8 @@ Public Class PrtLblCnfMstRecord
 
                 cmd = dAccess.CreatePreparedQuery(Sql.ToString)
                 cmd.ExecuteNoQuery()
+                cmd.Dispose()
+                cmd = Nothing
             Next
         Catch ex As Exception
             Throw ex
@@ -663,6 +665,8 @@ Public Class PrtLblCnfMstRecord
                 ' cmd.
                 cmd = dDataAccess.CreatePreparedQuery(Sql.ToString)
                 cmd.ExecuteNoQuery()
+                cmd.Dispose()
+                cmd = Nothing
             Next
         Catch ex As Exception
             Throw ex
