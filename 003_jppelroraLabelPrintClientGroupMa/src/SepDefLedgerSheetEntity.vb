@@ -169,6 +169,8 @@ Public Class SepDefLedgerSheetEntity
                 pq = dAccess.CreatePreparedQuery(sb.ToString)
 
                 pq.ExecuteNoQuery()
+                pq.Dispose()
+                pq = Nothing
             Next
         Catch ex As Exception
             Throw ex
@@ -362,6 +364,8 @@ Public Class SepDefLedgerSheetEntity
                 pq = dDataAccess.CreatePreparedQuery(sb.ToString)
 
                 pq.ExecuteNoQuery()
+                pq.Dispose()
+                pq = Nothing
             Next
 
         Catch ex As Exception
