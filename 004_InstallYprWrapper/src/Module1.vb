@@ -102,23 +102,23 @@ Module Module1
 
             ' リカバリーツール
             If File.Exists(RecoverTool_32bit) Then
-                CreateShortcut(shortcutFileRecover, RecoverTool_32bit, RecoverTool_32bit, "")
+                CreateShortcut(shortcutFileRecover, RecoverTool_32bit, appDir, "")
             End If
             If File.Exists(RecoverTool_64bit) Then
                 ' When both builds exist, this second call saves to the same .lnk path, so the
                 ' 64-bit target replaces the 32-bit one. The same holds for the delete tool below.
-                CreateShortcut(shortcutFileRecover, RecoverTool_64bit, RecoverTool_64bit, "")
+                CreateShortcut(shortcutFileRecover, RecoverTool_64bit, appDir, "")
             End If
 
             ' 最適化ツール
-            CreateShortcut(shortcutFileForceTool, ForceTool, ForceTool, "")
+            CreateShortcut(shortcutFileForceTool, ForceTool, appDir, "")
 
             ' 発送データ削除ツール
             If File.Exists(DeleteTool_32bit) Then
-                CreateShortcut(shortcutFileDeleteTool, DeleteTool_32bit, DeleteTool_32bit, "")
+                CreateShortcut(shortcutFileDeleteTool, DeleteTool_32bit, appDir, "")
             End If
             If File.Exists(DeleteTool_64bit) Then
-                CreateShortcut(shortcutFileDeleteTool, DeleteTool_64bit, DeleteTool_64bit, "")
+                CreateShortcut(shortcutFileDeleteTool, DeleteTool_64bit, appDir, "")
             End If
 
             ' マニュアルを開く
