@@ -2371,7 +2371,9 @@ Partial Public Class COM_FILE_CONVERT
                         printtype = "2"
                     End If
                     Call InsertTorikomiMeisaiPrint(LoopCount, "songaiyosyo_amn", "A9", torikomiNO, songaiKingaku.ToString, printtype, printKbn, renban)
-                    IsImportableData = result
+                    If IsImportableData <> "3" Then
+                        IsImportableData = result
+                    End If
                 End If
             End If
         End If
@@ -2440,7 +2442,9 @@ Partial Public Class COM_FILE_CONVERT
                     End If
                     Call SetField("haitatsushitei_ymd", "", ItemNewDataTable)
                     Call InsertTorikomiMeisaiPrint(LoopCount, "haitatsushitei_ymd", "B0", errTorikomiNO, haitatsuDate.ToString("yyyyMMdd"), printtype, printKbn, renban)
-                    IsImportableData = result
+                    If IsImportableData <> "3" Then
+                        IsImportableData = result
+                    End If
                 End If
             End If
         End If
@@ -2520,7 +2524,9 @@ Partial Public Class COM_FILE_CONVERT
                         End If
                         Call SetField("haitatsushitei_zon_kbn", "", ItemNewDataTable)
                         Call InsertTorikomiMeisaiPrint(LoopCount, "haitatsushitei_zon_kbn", "41", errTorikomiNO, "", printtype, printKbn, renban)
-                        IsImportableData = result
+                        If IsImportableData <> "3" Then
+                            IsImportableData = result
+                        End If
                     End If
                 ElseIf m_hHaitatsushiteiZonKbnList(haitatsushitei_zon_kbn) Is Nothing Then
                     errTorikomiNO = torikomiNO
@@ -2531,7 +2537,9 @@ Partial Public Class COM_FILE_CONVERT
                     End If
                     Call SetField("haitatsushitei_zon_kbn", "", ItemNewDataTable)
                     Call InsertTorikomiMeisaiPrint(LoopCount, "haitatsushitei_zon_kbn", "41", errTorikomiNO, "", printtype, printKbn, renban)
-                    IsImportableData = result
+                    If IsImportableData <> "3" Then
+                        IsImportableData = result
+                    End If
                 End If
             End If
         End If
@@ -2558,7 +2566,7 @@ Partial Public Class COM_FILE_CONVERT
         play_ymd = GetFieldValue("play_ymd", ItemNewDataTable)
         ' The play date is compared as a yyyyMMdd string with the planned shipping date or
         ' m_NowDate. An earlier play date is a level-2 warning with AG.
-        If Not String.IsNullOrEmpty(play_ymd) AndAlso play_ymd < haisoyotei_ymd Then
+        If Not String.IsNullOrEmpty(play_ymd) AndAlso play_ymd.Replace("/", "") < haisoyotei_ymd.Replace("/", "") Then
             If printtype <> "3" Then
                 result = "2"
                 printtype = "2"
