@@ -56,7 +56,7 @@ Partial Public Class COM_FILE_CONVERT
                 ' Mid is 1-based, so this keeps everything from the ninth character. Only a
                 ' 12-character kanri_no leaves exactly its last four, e.g. "…0003" gives 3.
                 ' The rest must be numeric or Convert.ToDecimal throws.
-                tmp = Mid(tmp, 9) ' 取込Ｃ の管理No の末尾４桁を取得
+                tmp = Mid(tmp, 9).Replace(" ", String.Empty) ' 取込Ｃ の管理No の末尾４桁を取得
                 Dim K As Decimal = Convert.ToDecimal(tmp)
 
 
@@ -170,7 +170,7 @@ KEY_BREAK:
                 Dim yuso_kosu2 As Integer = Utility.Core.ReplaceNullValueAsInteger(row("yuso_kosu"), 0)
                 Dim tmp As String = String.Empty
                 tmp = Utility.Core.ReplaceNullValueAsString(row("kanri_no"), String.Empty).Trim()
-                tmp = Mid(tmp, 9) ' 取込Ｃ の管理No の末尾４桁を取得
+                tmp = Mid(tmp, 9).Replace(" ", String.Empty) ' 取込Ｃ の管理No の末尾４桁を取得
                 Dim K As Decimal = Convert.ToDecimal(tmp)
 
 

@@ -122,7 +122,7 @@ Partial Public Class COM_FILE_CONVERT
                 Dim hasShohin_suryo As Boolean = Not String.IsNullOrEmpty(chkShinamei) AndAlso Not String.IsNullOrEmpty(chkSuryou) AndAlso Not chkSuryou.Trim().Equals("0")
                 Dim hasShohin_tanka As Boolean = Not String.IsNullOrEmpty(chkTanka) AndAlso Not chkTanka.Trim().Equals("0")
                 Dim drKanriNo As String = String.Empty
-                drKanriNo = Mid(Utility.Core.ReplaceNullValueAsString(querykeydata(0).Item("kanri_no"), String.Empty).Trim(), 9)
+                drKanriNo = Mid(Utility.Core.ReplaceNullValueAsString(querykeydata(0).Item("kanri_no"), String.Empty).Trim(), 9).Replace(" ", String.Empty)
                 mt_KanriNo = Utility.Core.ReplaceNullValueAsString(querykeydata(0).Item("kanri_no"), String.Empty).Trim()
                 Dim hasShohin_nm As Boolean = Not String.IsNullOrEmpty(chkShinamei)
                 Dim has_yuubin_sbt As Boolean = chkYuubinSbt.Trim().Equals("0") OrElse chkYuubinSbt.Trim().Equals("9")
@@ -309,7 +309,7 @@ Partial Public Class COM_FILE_CONVERT
                 Dim drKanriNo As String = String.Empty
                 ' This reads the kanri_no just copied from the filter parameters, which holds for
                 ' types 1 and 2.
-                drKanriNo = Mid(Utility.Core.ReplaceNullValueAsString(newDr("kanri_no"), String.Empty).Trim(), 9)
+                drKanriNo = Mid(Utility.Core.ReplaceNullValueAsString(newDr("kanri_no"), String.Empty).Trim(), 9).Replace(" ", String.Empty)
                 mt_KanriNo = Utility.Core.ReplaceNullValueAsString(newDr("kanri_no"), String.Empty).Trim()
                 Dim iKanriNo As Decimal = Convert.ToDecimal(drKanriNo)
 
