@@ -574,6 +574,7 @@ Partial Public Class DataImportExportForm
             strDate = frm.SelectDate.ToString("yyyy/MM/dd")
             argControl.Text = strDate
         End If
+        frm.Dispose()
     End Sub
     Private Sub btnOkuriKbn_NM_Click(sender As Object, e As System.EventArgs)
 

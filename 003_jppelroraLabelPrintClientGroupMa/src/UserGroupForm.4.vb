@@ -228,7 +228,7 @@ Partial Public Class UserGroupForm
 
                                     Else
                                         'パスワード照合
-                                        Dim psw As New FrmPassword(SystemContext.ComMemberID, SystemContext.ComPcID, ControlComGetter(cmbGroupNM))
+                                        Using psw As New FrmPassword(SystemContext.ComMemberID, SystemContext.ComPcID, ControlComGetter(cmbGroupNM))
                                         psw.SetPasswordLabel("選択したグループのパスワードを入力してください。")
                                         If psw.ShowDialog() = Windows.Forms.DialogResult.OK Then
                                             'パスワード照合が成功した
@@ -240,6 +240,7 @@ Partial Public Class UserGroupForm
                                             ' group.
                                             Return True
                                         End If
+                                        End Using
                                     End If
 
                                 End If
