@@ -117,6 +117,15 @@ Public Class Part001ExportTests
         IO.File.Delete(file)
     End Sub
 
+    ''' <summary>Keys without a record give a file with the header only, as the format is not listed in the filter master (code 64).</summary>
+    <Fact>
+    Public Sub KeysWithoutDataGiveAHeaderOnlyFile()
+        Context.Sql("delete from T070AtcMst where kiji_cd = 'P001A0'")
+        Dim file = Export("5", "記事TSV出力", ".csv", "P001A0")
+        Assert.Equal("記事コード" & vbTab & "記事名" & vbCrLf, IO.File.ReadAllText(file))
+        IO.File.Delete(file)
+    End Sub
+
     <Fact>
     Public Sub ArticlesAsTsvWithoutTrailingSeparatorInHeader()
         Context.Sql("delete from T070AtcMst where kiji_cd = 'P001A1'")

@@ -83,6 +83,24 @@ Public Class Part001ImportTests
         Assert.Null(Shipment("kanri_no", "S103"))
     End Sub
 
+    ''' <summary>A negative amount refuses the row, also when a later check only warns.</summary>
+    <Fact>
+    Public Sub ShipmentWithNegativeAmountIsRefusedAlsoWithAnEarlyDeliveryDate()
+        DeleteShipments("N1")
+        Context.Sql("update t070mststginpoupbdw set field_nm = 'haitatsushitei_ymd', field_type = '1', field_size_sys = 10 where data_nm = '発送予定CSV' and field_nm = 'shohin_jyuryo'")
+        Context.Sql("update t070mststginpoupbdw set field_nm = 'daibiki_shinadai_kingaku' where data_nm = '発送予定CSV' and field_nm = 'shohin_tanka'")
+        Dim counts As Hashtable
+        Try
+            counts = Import("1", "発送予定CSV", Encoding.GetEncoding("Shift_JIS"), "x",
+                            """N101"",""20261220"",""100-0001"",""東京都千代田区千代田1-1"",""山田太郎"",""03-1111-2222"",""りんご"",""1"",""P"","""",""20261201"",""-100""")
+        Finally
+            Context.Sql("update t070mststginpoupbdw set field_nm = 'shohin_jyuryo', field_type = '2', field_size_sys = 6 where data_nm = '発送予定CSV' and field_nm = 'haitatsushitei_ymd'")
+            Context.Sql("update t070mststginpoupbdw set field_nm = 'shohin_tanka' where data_nm = '発送予定CSV' and field_nm = 'daibiki_shinadai_kingaku'")
+        End Try
+        Assert.EndsWith("47,AF", Errors(counts, 1))
+        Assert.Null(Shipment("kanri_no", "N101"))
+    End Sub
+
     <Fact>
     Public Sub ShipmentBatchDefaults()
         DeleteShipments("B1")

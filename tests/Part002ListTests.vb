@@ -62,6 +62,19 @@ Public Class Part002ListTests
     End Sub
 
     <Fact>
+    Public Sub D1_OpensWhenALayoutHasTwoBranchNumbers()
+        Context.Sql("INSERT INTO T070PrtLblCnfMst SELECT (jsonb_populate_record(CAST(NULL AS T070PrtLblCnfMst), to_jsonb(p) || jsonb_build_object('comprint_eda_no', 2))).*" &
+                    " FROM T070PrtLblCnfMst p WHERE comprint_no = '1100510'")
+        Try
+            Using driver As New FormDriver, form = FormDriver.Open(New CustomerDataInquiryForm("0"))
+                Assert.True(CType(form.frgGrid.Cols("print_no").DataMap, IDictionary).Contains("1100510"))
+            End Using
+        Finally
+            Context.Sql("DELETE FROM T070PrtLblCnfMst WHERE comprint_no = '1100510' AND comprint_eda_no = 2")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub D2_SearchFindsShipmentByPartOfTheName()
         AddShipment("D2-A", "検索山田 太郎")
         AddShipment("D2-B", "検索鈴木 花子")
