@@ -135,7 +135,7 @@ Public Class Part001ImportTests
         DeleteShipments("R1")
         DeleteShipments("L1")
         Dim sjis = Encoding.GetEncoding("Shift_JIS")
-        ' layout 2 is read in the system's default encoding, whatever the filter's charset (COM_FILE_CONVERT.3.vb)
+        ' layout 2 is read in the system's default encoding, whatever the filter's charset (COM_FILE_CONVERT.DataRead.vb)
         Import("1", "発送予定明細繰返し", Encoding.Default, "R101,100-0001,東京都千代田区千代田1-1,山田太郎,りんご,2,みかん,3", "R102,,,鈴木花子,なし,1,,")
         Import("1", "発送予定ヘッダ明細", sjis, "H,L101,100-0001,東京都千代田区千代田1-1,山田太郎", "D,りんご,2", "D,みかん,3",
                "H,L102,104-0061,東京都中央区銀座1-1,鈴木花子", "D,なし,1")
