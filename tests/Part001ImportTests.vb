@@ -148,6 +148,30 @@ Public Class Part001ImportTests
         Assert.Null(Shipment("kanri_no", "R102"))
     End Sub
 
+    ''' <summary>In a fixed-length header-detail file, a short field of a later detail is reported for that detail.</summary>
+    <Fact>
+    Public Sub ShortFieldOfALaterFixedLengthDetailIsReported()
+        DeleteShipments("F1")
+        ' the seeded header-detail filter read as fixed length: line kind in byte 1, then the fields at these byte positions
+        Const Layout As String = "(values ('okyakusama_kanri_no', 2, 2, 4), ('todoke_kokyaku_zip', 3, 6, 8), ('todoke_kokyaku_adr1', 4, 14, 30)," &
+                                 " ('todoke_kokyaku1_nm', 5, 44, 10), ('shohin_nm', 2, 2, 10), ('shohin_suryo', 3, 12, 3)) v(f, column_no, pos, len)"
+        Const Filter As String = " where data_nm = '発送予定ヘッダ明細'"
+        Context.Sql("update t070mststginpoupher set data_form = '3', rech_size = 1" & Filter)
+        Context.Sql("update t070mststginpoupbdw set item_pos = v.pos, item_len = v.len from " & Layout & Filter & " and field_nm = v.f")
+        Dim counts As Hashtable
+        Try
+            Dim header = Function(key As String) "H" & key & "100-0001" & "東京都千代田区千代田1-1".PadRight(20) & "山田太郎  "
+            counts = Import("1", "発送予定ヘッダ明細", Encoding.GetEncoding("Shift_JIS"),
+                            header("F101"), "Dりんご      2", "Dなし", "Dみかん      3", header("F102"), "Dりんご      1")
+        Finally
+            Context.Sql("update t070mststginpoupher set data_form = '1', rech_size = null" & Filter)
+            Context.Sql("update t070mststginpoupbdw set item_pos = v.column_no, item_len = null from " & Layout & Filter & " and field_nm = v.f")
+        End Try
+        ' the name of the second detail is too short (53), and only there
+        Assert.Equal("なし:53", CStr(If(Context.Sql("select string_agg(field_value || ':' || err_naiyo, ',') from t070implistbody where syori_no = :no and field_nm = '品名'",
+                                                  "no", counts("SYORI_NO")), "")))
+    End Sub
+
     <Fact>
     Public Sub ShipmentUpdatesProductMaster()
         Context.Sql("delete from t070pdtmst where shohin_cd like 'M9%'")

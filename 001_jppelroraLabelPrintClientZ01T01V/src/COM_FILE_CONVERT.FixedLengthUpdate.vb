@@ -710,7 +710,9 @@ Partial Public Class COM_FILE_CONVERT
 
                                                     '返還項目設定
                                                     '前行と同データか確認
-                                                    If Not arrDataArrayList_Head(0).ToString() = strItem_val Then
+                                                    ' A detail field is compared by its own line, so each detail of
+                                                    ' the group reports its own length result.
+                                                    If Not arrDataArrayList_Data(intNowRECCNT).ToString() = strItem_val Then
                                                         tblInOutBTbl.Rows(intWk_ToUp)("RET_INF") = intRet_Inf
                                                         strErrFlgTest += strFieldNm & strTableNm
                                                     ElseIf strErrFlgTest.IndexOf(strFieldNm & strTableNm) < 0 Then
@@ -721,6 +723,8 @@ Partial Public Class COM_FILE_CONVERT
                                                         '既にエラーメッセージは出力されているのでエラーは出力しない。
                                                         tblInOutBTbl.Rows(intWk_ToUp)("RET_INF") = 0
                                                     End If
+                                                    ' The header line stays the value to compare with, as the header
+                                                    ' fields of the next detail are read from it.
                                                     strItem_val = arrDataArrayList_Head(0).ToString()
 
                                                 End If
