@@ -309,11 +309,12 @@ Partial Public Class COM_FILE_CONVERT
     ''' <param name="srcList">1レコード文字列のリスト</param>
     ''' <remarks></remarks>
     Private Sub OutputNoImportDataToTextFile(ByVal filepath As String, ByVal srcList As List(Of String), ByVal rowList As List(Of Integer))
-        Using importFS As New FileStream(filepath, FileMode.OpenOrCreate, FileAccess.Write, FileShare.None)
+        Using importFS As New FileStream(filepath, FileMode.Create, FileAccess.Write, FileShare.None)
             Try
 
-                ' Written in Encoding.Default, the system ANSI code page on .NET Framework.
-                Dim writer As New StreamWriter(importFS, System.Text.Encoding.Default)
+                ' Written in Encoding.Default, the system ANSI code page on .NET Framework. The
+                ' writer leaves the stream open, so the Finally below can flush and close it.
+                Dim writer As New StreamWriter(importFS, System.Text.Encoding.Default, 1024, True)
 
                 ' 見出しはそのまま登録
                 For i As Integer = 0 To m_argColheader_Line_Cnt - 1

@@ -59,12 +59,11 @@ Partial Public Class COM_FILE_CONVERT
                             Core.ReplaceNullValueAsInteger(item("split_srt"), 0)
                         Dim split_len As Integer =
                             Core.ReplaceNullValueAsInteger(item("split_len"), 0)
-                        ' When both are positive, the split range replaces the item range
-                        ' completely and is read from the start of the whole line. Example:
-                        ' ITEM_POS 10, ITEM_LEN 8, split_srt 3, split_len 2 takes 2 characters
-                        ' from index 2 of the line, not from inside the item.
+                        ' When both are positive, the split range is read from inside the item,
+                        ' as in the delimited path. Example: ITEM_POS 10, ITEM_LEN 8, split_srt
+                        ' 3, split_len 2 takes 2 characters from position 12 of the line.
                         If split_srt > 0 AndAlso split_len > 0 Then
-                            pos = split_srt
+                            pos = Math.Abs(pos) + split_srt - 1
                             length = split_len
                         End If
 
